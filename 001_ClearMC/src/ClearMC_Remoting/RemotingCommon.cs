@@ -1,0 +1,37 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Runtime.CompilerServices;
+
+namespace ClearMC.ClearMC_Remoting
+{
+    public class RemotingCommon : MarshalByRefObject
+    {
+        private static List<object> _dataList = new List<object>();
+
+        public void AddData(object data)
+        {
+            lock (_dataList)
+            {
+                _dataList.Add(RuntimeHelpers.GetObjectValue(data));
+            }
+        }
+
+        public object[] GetData()
+        {
+            object[] result;
+            lock(_dataList)
+            {
+                result = _dataList.ToArray();
+                _dataList.Clear();
+            }
+
+            return result;
+        }
+    }
+
+    public enum RemotingChannelType
+    {
+        HTTP, TCP, IPC
+    }
+}

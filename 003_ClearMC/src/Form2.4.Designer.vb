@@ -1,0 +1,60 @@
+Partial Class Form2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnIPAddNew As System.Windows.Forms.Button
+    Friend WithEvents txtIPen4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPen3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPen2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPen1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPst4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPst3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPst2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtIPst1 As System.Windows.Forms.TextBox
+    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents lstIpList As System.Windows.Forms.ListBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents numPopUpwait As System.Windows.Forms.NumericUpDown
+    Friend WithEvents btnngen As System.Windows.Forms.Button
+    Friend WithEvents txtTitle As System.Windows.Forms.TextBox
+    Friend WithEvents chkTitle As System.Windows.Forms.CheckBox
+    Friend WithEvents rdoAccount5 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoAccount4 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoAccount3 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoAccount2 As System.Windows.Forms.RadioButton
+    Friend WithEvents rdoAccount1 As System.Windows.Forms.RadioButton
+    Friend WithEvents txtAccount As System.Windows.Forms.TextBox
+    Friend WithEvents Button19 As System.Windows.Forms.Button
+    Friend WithEvents Button20 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkFilterOn2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents btnWordAdd1 As System.Windows.Forms.Button
+    Friend WithEvents btnWordAdd As System.Windows.Forms.Button
+    Friend WithEvents btnWordDelete As System.Windows.Forms.Button
+    Friend WithEvents btnWordDel2 As System.Windows.Forms.Button
+    Friend WithEvents Button28 As System.Windows.Forms.Button
+    Friend WithEvents pnlFilterWord As System.Windows.Forms.Panel
+    Friend WithEvents pnlSound As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents btnSoundSelect2 As System.Windows.Forms.Button
+    Friend WithEvents lstSpecialMail As System.Windows.Forms.ListBox
+    Friend WithEvents btnSoundPlay2 As System.Windows.Forms.Button
+    Friend WithEvents btnSoundStop2 As System.Windows.Forms.Button
+    Friend WithEvents txtSpecialSoundFile As System.Windows.Forms.TextBox
+    Friend WithEvents btnSoundDell As System.Windows.Forms.Button
+    Friend WithEvents btnSoundAdd As System.Windows.Forms.Button
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents lstSafeAddress As System.Windows.Forms.ListBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+
+End Class

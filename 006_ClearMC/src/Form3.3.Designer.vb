@@ -1,0 +1,52 @@
+Partial Class Form3
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents 迷惑メールToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 差出人を受信拒否リストに登録ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents このメールは迷惑メールですToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents 差出人をセーフリストに登録ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents このメールは迷惑メールではありませんToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents trsDel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents trsServerDel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents trsMeiwaku As System.Windows.Forms.ToolStripButton
+    Friend WithEvents trsKyohiList As System.Windows.Forms.ToolStripButton
+    Friend WithEvents trsNotMeiwaku As System.Windows.Forms.ToolStripButton
+    Friend WithEvents trsSafeList As System.Windows.Forms.ToolStripButton
+    Friend WithEvents txtAccount As System.Windows.Forms.TextBox
+    Friend WithEvents cboAccount As System.Windows.Forms.ComboBox
+    Friend WithEvents トレーニングを行うToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TReceivedMailListAllBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents T_ReceivedMailListAllTableAdapter As ClearMC.ClearMCDataSetTableAdapters.T_ReceivedMailListAllTableAdapter
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents プレビューウィンドToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents txtPreView As TextBox
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents ToolStrip4 As ToolStrip
+    Friend WithEvents tstAccount1 As ToolStripButton
+    Friend WithEvents tstAccount2 As ToolStripButton
+    Friend WithEvents tstAccount3 As ToolStripButton
+    Friend WithEvents tstAccount4 As ToolStripButton
+    Friend WithEvents tstAccount5 As ToolStripButton
+    Friend WithEvents ToolStrip5 As ToolStrip
+    Friend WithEvents trsMailCheck As ToolStripButton
+    Friend WithEvents trsMailer As ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents tsrSetting As ToolStripButton
+    Friend WithEvents Button2 As Button
+    Friend WithEvents ツールToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents メールチェックToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 規定のメーラーを起動するToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 設定ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents ヘルプToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents バージョン情報ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents サポートToolStripMenuItem As ToolStripMenuItem
+End Class
