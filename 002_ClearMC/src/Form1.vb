@@ -111,6 +111,9 @@ Public Class Form1
         End If
 
         ' DBファイルコピー
+        If File.Exists(MyApplication.UserAppDataPath & "\ClearMC.mdb") = False Then
+            File.Copy(GetAppPath() & "\ClearMC.mdb", MyApplication.UserAppDataPath & "\ClearMC.mdb")
+        End If
         Dim wkDBUpdateSW As Integer = 0
         Dim ConnectionStringBuilder As New OleDbConnectionStringBuilder
         If wkDBUpdateSW = 0 Then

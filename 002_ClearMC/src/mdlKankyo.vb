@@ -82,7 +82,7 @@ Module mdlKankyo
 
         Dim Kankyo As New Settings()
 
-        Dim asPath As String = My.MyApplication.UserAppDataPath & "\settings.config"
+        Dim asPath As String = MyApplication.UserAppDataPath & "\settings.config"
 
         ' With no file yet, a default Settings object is written first, so the open below always
         ' finds a file.
@@ -297,7 +297,7 @@ Module mdlKankyo
 
         Dim Kankyo As New Settings2()
 
-        Dim asPath As String = My.MyApplication.UserAppDataPath & "\settings.config"
+        Dim asPath As String = MyApplication.UserAppDataPath & "\settings.config"
 
         If File.Exists(asPath) = False Then
 
@@ -529,7 +529,7 @@ Module mdlKankyo
 
         Dim Kankyo As New Settings2()
 
-        Dim asPath As String = My.MyApplication.UserAppDataPath & "\settings.config"
+        Dim asPath As String = MyApplication.UserAppDataPath & "\settings.config"
 
         ' When no file exists, a default Settings2 is serialized first so the read below finds a
         ' file.
@@ -751,7 +751,7 @@ Module mdlKankyo
 
         Dim Kankyo As New Settings2()
 
-        Dim asPath As String = My.MyApplication.UserAppDataPath & "\settings.config"
+        Dim asPath As String = MyApplication.UserAppDataPath & "\settings.config"
 
         ' hyouzi is the separator: empty before the first account and ";" after it, so five values
         ' always give four separators. For example, names "a", "b", "", "d", "e" become

@@ -64,20 +64,14 @@ Module mdlEncryption
 
     ' Encryptorプロパティプロシージャ
     Private Function Encryptor() As System.Security.Cryptography.ICryptoTransform
-        If (mEncryptor Is Nothing) = False Then
-            Return mEncryptor
-        End If
-
+        '変換オブジェクトは毎回作成する(Monoでは最終ブロックの後も前回の状態が残る)
         '暗号変換オブジェクトの作成(暗号化）
         mEncryptor = CryptoProvider().CreateEncryptor()
 
         Return mEncryptor
     End Function
     Private Function EncryptorLicence() As System.Security.Cryptography.ICryptoTransform
-        If (mEncryptorLicence Is Nothing) = False Then
-            Return mEncryptorLicence
-        End If
-
+        '変換オブジェクトは毎回作成する(Monoでは最終ブロックの後も前回の状態が残る)
         '暗号変換オブジェクトの作成(暗号化）
         mEncryptorLicence = CryptoProviderLicence().CreateEncryptor()
 
@@ -86,20 +80,14 @@ Module mdlEncryption
 
     ' Decryptorプロパティプロシージャ
     Private Function Decryptor() As System.Security.Cryptography.ICryptoTransform
-        If (mDecryptor Is Nothing) = False Then
-            Return mDecryptor
-        End If
-
+        '変換オブジェクトは毎回作成する(Monoでは最終ブロックの後も前回の状態が残る)
         '暗号変換オブジェクトの作成(復号化)
         mDecryptor = CryptoProvider().CreateDecryptor()
 
         Return mDecryptor
     End Function
     Private Function DecryptorLicence() As System.Security.Cryptography.ICryptoTransform
-        If (mDecryptorLicence Is Nothing) = False Then
-            Return mDecryptorLicence
-        End If
-
+        '変換オブジェクトは毎回作成する(Monoでは最終ブロックの後も前回の状態が残る)
         '暗号変換オブジェクトの作成(復号化)
         mDecryptorLicence = CryptoProviderLicence().CreateDecryptor()
 
@@ -118,10 +106,11 @@ Module mdlEncryption
         Dim copyPos As Integer = 0
 
         If data.Length <= newSize Then
-            '配列が小さい場合、先頭からコピーしてサイズを大きくする
+            '配列が小さい場合、先頭から繰り返しコピーしてサイズを大きくする
+            '(0で埋めた8バイトはDESの弱いキーとなり、Monoでは使えない)
 
-            For i As Integer = 0 To data.Length - 1
-                newData(i) = data(i)
+            For i As Integer = 0 To newSize - 1
+                newData(i) = data(i Mod data.Length)
             Next i
         Else
             '配列が大きい場合、XORを取りながら小さくする

@@ -1,0 +1,33 @@
+Imports Mono.Data.Sqlite
+
+''' <summary>ClearMC.exe, the main program in the tray.</summary>
+Public Class MainProgramTests
+
+    <Fact>
+    Public Sub FirstRunWritesSettingsAndDatabaseThenLaterRunsStayInTheTray()
+        Using programs As New Programs
+            Dim settings As String = Path.Combine(programs.DataFolder, "settings.config")
+            Dim database As String = Path.Combine(programs.DataFolder, "ClearMC.mdb")
+
+            Dim first As Process = programs.Start("ClearMC.exe")
+            Assert.True(Programs.WaitFor(Function() File.Exists(database) AndAlso Directory.Exists(Path.Combine(programs.DataFolder, "ReceivedMailData"))))
+            Assert.True(Programs.WaitFor(Function() File.Exists(settings) AndAlso File.ReadAllText(settings).Contains("<Interval>600</Interval>")))
+            Using connection As New SqliteConnection("Data Source=" & database)
+                connection.Open()
+                Using command As New SqliteCommand("SELECT count(*) FROM T_Country WHERE 国コード='JP'", connection)
+                    Assert.Equal(1L, command.ExecuteScalar())
+                End Using
+            End Using
+            Threading.Thread.Sleep(3000)
+            Assert.False(first.HasExited)
+            first.Kill()
+            first.WaitForExit()
+
+            Dim written As String = File.ReadAllText(settings)
+            Dim later As Process = programs.Start("ClearMC.exe")
+            Threading.Thread.Sleep(8000)
+            Assert.False(later.HasExited)
+            Assert.Equal(written, File.ReadAllText(settings))
+        End Using
+    End Sub
+End Class
