@@ -110,6 +110,9 @@ Public Class Form1
 
         End If
 
+        ' CLMchk.exeにはパスワード保存キーを渡す
+        pubUID = cCryptoKey
+
         ' DBファイルコピー
         If File.Exists(MyApplication.UserAppDataPath & "\ClearMC.mdb") = False Then
             File.Copy(GetAppPath() & "\ClearMC.mdb", MyApplication.UserAppDataPath & "\ClearMC.mdb")

@@ -641,11 +641,11 @@ Friend Module mdlEncryption
         Dim wk As String() = Split(My.User.Name.ToString, "\", , CompareMethod.Binary)
         Dim wkDomain As String = wk(0)
         Dim wkUser As String = wk(1)
-        cCryptoKey = Right("saltx" & wkDomain, 5) & Right("saltx" & wkUser, 5)
+        cCryptoKey = Right("fensavan" & wkDomain, 5) & Right("fensavan" & wkUser, 5)
 
         Return False
 L0:
-        cCryptoKey = Right("saltx", 5) & Right("saltx", 5)
+        cCryptoKey = Right("fensavan", 5) & Right("fensavan", 5)
         Return True
 
     End Function

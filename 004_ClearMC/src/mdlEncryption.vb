@@ -50,7 +50,7 @@ Module mdlEncryption
 
     Private Function Encryptor() As ICryptoTransform
 
-        If mEncryptor IsNot Nothing Then Return (mEncryptor)
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
 
         mEncryptor = CryptoProvider.CreateEncryptor()
         Return (mEncryptor)
@@ -58,7 +58,7 @@ Module mdlEncryption
     End Function
     Private Function EncryptorLicence() As ICryptoTransform
 
-        If mEncryptorLicence IsNot Nothing Then Return (mEncryptorLicence)
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
 
         mEncryptorLicence = CryptoProviderLicence.CreateEncryptor()
         Return (mEncryptorLicence)
@@ -66,7 +66,7 @@ Module mdlEncryption
     End Function
     Private Function Decryptor() As ICryptoTransform
 
-        If mDecryptor IsNot Nothing Then Return (mDecryptor)
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
 
         mDecryptor = CryptoProvider.CreateDecryptor()
         Return (mDecryptor)
@@ -74,7 +74,7 @@ Module mdlEncryption
     End Function
     Private Function DecryptorLicence() As ICryptoTransform
 
-        If mDecryptorLicence IsNot Nothing Then Return (mDecryptorLicence)
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
 
         mDecryptorLicence = CryptoProviderLicence.CreateDecryptor()
         Return (mDecryptorLicence)
@@ -90,8 +90,9 @@ Module mdlEncryption
             Dim newData(newSize - 1) As Byte
             Dim pointer As Integer = 0
             If (data.Length <= newSize) Then
-                For i As Integer = 0 To (data.Length - 1)
-                    newData(i) = data(i)
+                ' The key is repeated to fill: a block of zeros is a weak DES key Mono refuses.
+                For i As Integer = 0 To (newSize - 1)
+                    newData(i) = data(i Mod data.Length)
                 Next
             Else
                 For i As Integer = 0 To (data.Length - 1)

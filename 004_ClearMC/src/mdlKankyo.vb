@@ -87,7 +87,7 @@ Module mdlKankyo
         Dim settings2 As New Settings2()
 
         '読み込むファイル名
-        Dim fileName As String = My.MyApplication.UserAppDataPath & "\settings.config"
+        Dim fileName As String = MyApplication.UserAppDataPath & "\settings.config"
         'ファイルが存在しないときは、デフォルトの設定で作成する 
         If System.IO.File.Exists(fileName) = False Then
             '書き込むファイルが既に存在している場合は、上書きする
@@ -270,7 +270,7 @@ Module mdlKankyo
         Dim settings2 As New Settings2()
 
         '読み込むファイル名
-        Dim fileName As String = My.MyApplication.UserAppDataPath & "\settings.config"
+        Dim fileName As String = MyApplication.UserAppDataPath & "\settings.config"
 
         Dim Delimiter As String = ""
 

@@ -3,8 +3,8 @@ Module mdlEncryption
     '***************************************
     '非公開変数
     '暗号化キー
-    Private cCryptoKey As String,
-            cCryptoKeyLicence As String = "LICENCE_KEY_PLACEHOLDER"
+    Friend cCryptoKey As String
+    Private cCryptoKeyLicence As String = "LICENCE_KEY_PLACEHOLDER"
     'CryptoServiceProviderオブジェクト
     Public Licence As Boolean = False
     Private mCryptoProvider As System.Security.Cryptography.TripleDESCryptoServiceProvider,

@@ -145,7 +145,7 @@ Namespace Global.System.Data.OleDb
         ''' <summary>Quoted strings, kept as they are, and the text between them.</summary>
         Private ReadOnly Quoted As New Regex("('[^']*')+")
         ''' <summary>DELETE *, DELETE col, ... and DELETE T.col FROM (T): SQLite takes DELETE FROM T.</summary>
-        Private ReadOnly DeleteHead As New Regex("^\s*DELETE\b.*?\bFROM\s*\(?\s*(\w+)\s*\)?", RegexOptions.IgnoreCase)
+        Private ReadOnly DeleteHead As New Regex("^\s*DELETE\b.*?\bFROM\s*\(?\s*(\w+)(?:\s*\))?", RegexOptions.IgnoreCase)
         Private ReadOnly UpdateTable As New Regex("^\s*UPDATE\s+(\w+)", RegexOptions.IgnoreCase)
         Private ReadOnly DateLiteral As New Regex("#([^#]+)#")
         Private ReadOnly BooleanWord As New Regex("\b(True|False)\b", RegexOptions.IgnoreCase)

@@ -21,6 +21,64 @@ Public Class Programs
         End Get
     End Property
 
+    ''' <summary>The password key every program shares; ClearMC.exe hands it to CLMchk.exe.</summary>
+    Public Const Key As String = "savansavan"
+
+    ''' <summary>The data folder with the template database in it, as ClearMC.exe leaves it.</summary>
+    Public Sub PrepareData()
+        Directory.CreateDirectory(DataFolder)
+        File.Copy(Path.Combine(BinFolder, "ClearMC.mdb"), Path.Combine(DataFolder, "ClearMC.mdb"), True)
+    End Sub
+
+    ''' <summary>
+    ''' Writes settings.config with the first account on the test mail server; the other
+    ''' elements, as name and value, override Settings2's defaults.
+    ''' </summary>
+    Public Sub WriteSettings(protocol As Integer, port As Integer, Optional password As String = "secret", Optional ssl As Boolean = False, Optional elements As String(,) = Nothing)
+        Dim xml As New Text.StringBuilder("<?xml version=""1.0""?><Settings2 xmlns=""ClearMC"">")
+        xml.Append("<Server>127.0.0.1;;;;</Server><User>test;;;;</User>")
+        xml.Append("<Password>" & Encrypt(password) & ";;;;</Password>")
+        xml.Append("<Port>" & port & ";110;110;110;110</Port><Protocol>" & protocol & ";0;0;0;0</Protocol>")
+        xml.Append("<SSL>" & If(ssl, "-1", "0") & ";0;0;0;0</SSL>")
+        If elements IsNot Nothing Then
+            For i As Integer = 0 To elements.GetLength(0) - 1
+                xml.Append("<" & elements(i, 0) & ">" & elements(i, 1) & "</" & elements(i, 0) & ">")
+            Next
+        End If
+        xml.Append("</Settings2>")
+        Directory.CreateDirectory(DataFolder)
+        File.WriteAllText(Path.Combine(DataFolder, "settings.config"), xml.ToString())
+    End Sub
+
+    ''' <summary>A password as the programs save it, through CLMchk.exe's own mdlEncryption.</summary>
+    Public Shared Function Encrypt(password As String) As String
+        Dim encryption As Type = Reflection.Assembly.LoadFrom(Path.Combine(BinFolder, "CLMchk.exe")).GetType("ClearMC.mdlEncryption")
+        encryption.GetMethod("CryptoKeySet").Invoke(Nothing, {Key})
+        Return CStr(encryption.GetMethod("GetEncryptString").Invoke(Nothing, {password}))
+    End Function
+
+    ''' <summary>Rows of a query on the data folder's ClearMC.mdb.</summary>
+    Public Function Query(sql As String) As List(Of Object())
+        Dim rows As New List(Of Object())
+        Using connection As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(DataFolder, "ClearMC.mdb")), command As New Mono.Data.Sqlite.SqliteCommand(sql, connection)
+            connection.Open()
+            Using reader As Mono.Data.Sqlite.SqliteDataReader = command.ExecuteReader()
+                While reader.Read()
+                    Dim row(reader.FieldCount - 1) As Object
+                    reader.GetValues(row)
+                    rows.Add(row)
+                End While
+            End Using
+        End Using
+        Return rows
+    End Function
+
+    ''' <summary>Runs a program to its end.</summary>
+    Public Sub Run(program As String, Optional arguments As String = "")
+        Dim running As Process = Start(program, arguments)
+        Assert.True(running.WaitForExit(120000), program & " did not end")
+    End Sub
+
     Public Function Start(program As String, Optional arguments As String = "") As Process
         Dim info As New ProcessStartInfo("mono", """" & Path.Combine(BinFolder, program) & """ " & arguments) With {
             .UseShellExecute = False}
