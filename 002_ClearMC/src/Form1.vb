@@ -247,7 +247,7 @@ Public Class Form1
         If Not ipAddress Is Nothing Then
             Dim channelType As ClearMC.ClearMC_Remoting.RemotingChannelType = CType(wkProtcolTypeNo, ClearMC.ClearMC_Remoting.RemotingChannelType)
             Try
-                ClearMC_Remoting.RemotingClient.RegisterChannel(channelType, ipAddress, 18080, wkPortName, "Moto/ClearMailChecker")
+                ClearMC_Remoting.RemotingClient.RegisterChannel(channelType, ipAddress, 18080, wkPortName, "Torlalio/ClearMailChecker")
             Catch ex As Exception
             End Try
         End If
@@ -274,7 +274,6 @@ Public Class Form1
                     サポートToolStripMenuItem.Visible = False
                 End If
             Case Else
-                CheckStopFlg = False
         End Select
 
     End Sub
@@ -894,7 +893,7 @@ Public Class Form1
         If Not ipAddress Is Nothing Then
             Dim channelType As ClearMC.ClearMC_Remoting.RemotingChannelType = CType(wkProtcolTypeNo, ClearMC.ClearMC_Remoting.RemotingChannelType)
             Try
-                ClearMC_Remoting.RemotingServer.RegisterChannel(channelType, ipAddress, 18080, "ClearMailCheckerMain", "Moto/ClearMailChecker")
+                ClearMC_Remoting.RemotingServer.RegisterChannel(channelType, ipAddress, 18080, "ClearMailCheckerMain", "Torlalio/ClearMailChecker")
             Catch ex As Exception
             End Try
         End If

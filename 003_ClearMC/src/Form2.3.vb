@@ -250,7 +250,7 @@ Partial Public Class Form2
         ' If wkIP does not parse, the rest of the setup is skipped: font lists, language and the
         ' OpenCheck message.
         If IP IsNot Nothing Then
-            Dim Channel As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.TCP
+            Dim Channel As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.IPC
             Try
                 ' This form listens on port 18080 as ClearMailCheckerSetting. If registration
                 ' fails, Load returns with the font lists unfilled and nothing sent.
@@ -321,7 +321,7 @@ Partial Public Class Form2
         Dim IP As IPAddress = Nothing
         IPAddress.TryParse(wkIP, IP)
         If IP IsNot Nothing Then
-            Dim Channel As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.TCP
+            Dim Channel As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.IPC
             Try
                 ClearMC_Remoting.RemotingClient.RegisterChannel(Channel, IP, 18080, wkPortName, "Torlalio/ClearMailChecker")
             Catch ex As Exception

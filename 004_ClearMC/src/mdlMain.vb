@@ -116,7 +116,7 @@ Module mdlMain
         Dim localHost As IPAddress = Nothing
         IPAddress.TryParse(wkIP, localHost)
         If Not localHost Is Nothing Then
-            Dim channelType As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.Tcp
+            Dim channelType As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.IPC
             Try
                 'クライアントの登録と作成
                 ClearMC_Remoting.RemotingClient.RegisterChannel(channelType, localHost, 18080, wkPortName, "Torlalio/ClearMailChecker")
@@ -244,7 +244,7 @@ Module mdlMain
                 End If
             End If
             If wkError = True Then
-                RemotingSend("ClearMailCheckerMain", "MailCheckBadEnd")
+                RemotingSend("ClearMailCheckerMain", "MailChecKBadEnd")
             ElseIf MailCnt > 0 Then
                 RemotingSend("ClearMailCheckerPopup", "ClearMPopupReflesh")
                 PopupOpen()
@@ -254,7 +254,7 @@ Module mdlMain
                 RemotingSend("ClearMailCheckerMain", "MailCheckNomail")
             End If
         Catch ex As Exception
-            RemotingSend("ClearMailCheckerMain", "MailCheckBadEnd")
+            RemotingSend("ClearMailCheckerMain", "MailChecKBadEnd")
         End Try
     End Sub
 

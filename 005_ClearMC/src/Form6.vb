@@ -174,7 +174,7 @@ Public Class Form6
         IPAddress.TryParse(WKIP, wkIPAddress)
         If Not IsNothing(wkIPAddress) Then
             ' チャネルの種類
-            Dim Type As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.Tcp
+            Dim Type As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.IPC
             Try
                 ' クライアントのチャネル登録
                 ClearMC_Remoting.RemotingClient.RegisterChannel(Type, wkIPAddress, 18080, wkPortName, "Torlalio/ClearMailChecker")
@@ -579,7 +579,7 @@ Public Class Form6
         IPAddress.TryParse(WKIP, wkIPAddress)
         If Not IsNothing(wkIPAddress) Then
             ' チャネルの種類
-            Dim Type As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.Tcp
+            Dim Type As ClearMC_Remoting.RemotingChannelType = ClearMC_Remoting.RemotingChannelType.IPC
             Try
                 ' サーバーのチャネル登録
                 ClearMC_Remoting.RemotingServer.RegisterChannel(Type, wkIPAddress, 18080, "ClearMailCheckerPopup", "Torlalio/ClearMailChecker")

@@ -120,10 +120,10 @@ Partial Public Class Form3
         ' If the address does not parse, no channel is registered and neither the standalone check
         ' nor the popup close is sent.
         If localhost IsNot Nothing Then
-            Dim myChanelType As RemotingChannelType = RemotingChannelType.Both
+            Dim myChanelType As RemotingChannelType = RemotingChannelType.IPC
             Try
                 RemotingServer.RegisterChannel(myChanelType, localhost, 18080, "ClearMailCheckerView", _
-                                               "Moto/ClearMailChecker")
+                                               "Torlalio/ClearMailChecker")
             Catch ex As Exception
                 ' If this port cannot be registered, the load ends here, before the main program
                 ' is contacted.
@@ -185,10 +185,10 @@ Partial Public Class Form3
         System.Net.IPAddress.TryParse(wkIp, sv_ip)
 
         If sv_ip IsNot Nothing Then
-            Dim myChanelType As RemotingChannelType = RemotingChannelType.Both
+            Dim myChanelType As RemotingChannelType = RemotingChannelType.IPC
             Try
                 RemotingClient.RegisterChannel(myChanelType, sv_ip, 18080, wkPortName, _
-                                               "Moto/ClearMailChecker")
+                                               "Torlalio/ClearMailChecker")
             Catch ex As Exception
 
             End Try

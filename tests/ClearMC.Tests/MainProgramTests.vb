@@ -31,3 +31,55 @@ Public Class MainProgramTests
         End Using
     End Sub
 End Class
+
+''' <summary>ClearMC.exe and CLMchk.exe passing commands through remoting.</summary>
+Public Class MainProgramCheckingTests
+    Implements IDisposable
+
+    Private ReadOnly Programs As New Programs
+
+    Public Sub New()
+        MailServer.Clear()
+        Programs.PrepareData()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Programs.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub StartDelayAndIntervalStartTheCheckerWithTheKey()
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "1"}, {"Interval", "3"}})
+        Programs.FirstRun()
+        MailServer.DeliverMail("sender@example.com", "一通目")
+        Programs.Start("ClearMC.exe")
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 1))
+
+        MailServer.DeliverMail("sender@example.com", "二通目")
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 2))
+    End Sub
+
+    <Fact>
+    Public Sub CommandsStartTheCheckerForOneOrAllAccounts()
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "600"}})
+        Programs.FirstRun()
+        Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+        MailServer.DeliverMail("sender@example.com", "一通目")
+        RemotingPeer.Send("ClearMailCheckerMain", "MailCheckStart0")
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 1))
+
+        MailServer.DeliverMail("sender@example.com", "二通目")
+        RemotingPeer.Send("ClearMailCheckerMain", "MailCheckAllStart")
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 2))
+    End Sub
+
+    <Fact>
+    Public Sub AGoodEndTellsThePopupToRefresh()
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "600"}})
+        Using popup As New RemotingPeer("ClearMailCheckerPopup")
+            Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+            RemotingPeer.Send("ClearMailCheckerMain", "MailCheckGoodEnd")
+            Assert.True(popup.WaitFor("ClearMPopupReflesh"))
+        End Using
+    End Sub
+End Class

@@ -1,5 +1,6 @@
 ''' <summary>
-''' Runs the built programs from bin/ as a user does: under Mono with MONO_IOMAP=all, on the
+''' Runs the built programs from bin/ as a user does: under Mono with MONO_IOMAP=all and
+''' MONO_PATH at bin/ (see the README), on the
 ''' display the tests run under, with a home folder of the test's own.
 ''' </summary>
 Public Class Programs
@@ -21,8 +22,25 @@ Public Class Programs
         End Get
     End Property
 
+    ''' <summary>
+    ''' ClearMC.exe's own mdlEncryption, keyed as the running program keys it: under its Windows
+    ''' authentication the user is the current Windows identity.
+    ''' </summary>
+    Private Shared ReadOnly Encryption As Type = LoadEncryption()
+
+    Private Shared Function LoadEncryption() As Type
+        Threading.Thread.CurrentPrincipal = New Security.Principal.WindowsPrincipal(Security.Principal.WindowsIdentity.GetCurrent())
+        Dim encryption As Type = Reflection.Assembly.LoadFrom(Path.Combine(BinFolder, "ClearMC.exe")).GetType("ClearMC.mdlEncryption")
+        encryption.GetMethod("CryptoKeySet").Invoke(Nothing, Nothing)
+        Return encryption
+    End Function
+
     ''' <summary>The password key every program shares; ClearMC.exe hands it to CLMchk.exe.</summary>
-    Public Const Key As String = "savansavan"
+    Public Shared ReadOnly Property Key As String
+        Get
+            Return CStr(Encryption.GetField("cCryptoKey", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing))
+        End Get
+    End Property
 
     ''' <summary>The data folder with the template database in it, as ClearMC.exe leaves it.</summary>
     Public Sub PrepareData()
@@ -50,11 +68,9 @@ Public Class Programs
         File.WriteAllText(Path.Combine(DataFolder, "settings.config"), xml.ToString())
     End Sub
 
-    ''' <summary>A password as the programs save it, through CLMchk.exe's own mdlEncryption.</summary>
+    ''' <summary>A password as the programs save it.</summary>
     Public Shared Function Encrypt(password As String) As String
-        Dim encryption As Type = Reflection.Assembly.LoadFrom(Path.Combine(BinFolder, "CLMchk.exe")).GetType("ClearMC.mdlEncryption")
-        encryption.GetMethod("CryptoKeySet").Invoke(Nothing, {Key})
-        Return CStr(encryption.GetMethod("GetEncryptString").Invoke(Nothing, {password}))
+        Return CStr(Encryption.GetMethod("GetEncryptString").Invoke(Nothing, {password}))
     End Function
 
     ''' <summary>Rows of a query on the data folder's ClearMC.mdb.</summary>
@@ -73,6 +89,38 @@ Public Class Programs
         Return rows
     End Function
 
+    ''' <summary>How many mails the data folder's T_ReceivedMailList lists.</summary>
+    Public Function MailCount() As Long
+        Return CLng(Query("SELECT count(*) FROM T_ReceivedMailList").Single()(0))
+    End Function
+
+    ''' <summary>
+    ''' Runs ClearMC.exe's first start, which stops its timers to open the settings, and ends
+    ''' it once its user settings are saved: later starts are as a user's everyday start.
+    ''' </summary>
+    Public Sub FirstRun()
+        Dim first As Process = Start("ClearMC.exe")
+        Assert.True(WaitFor(Function() Directory.Exists(Path.Combine(Home, ".local")) AndAlso
+                                Directory.GetFiles(Path.Combine(Home, ".local"), "user.config", SearchOption.AllDirectories).Any()))
+        Threading.Thread.Sleep(1000)
+        first.Kill()
+        first.WaitForExit()
+    End Sub
+
+    ''' <summary>Starts a program and waits until its remoting server takes commands.</summary>
+    Public Function StartServing(program As String, portName As String) As Process
+        Dim started As Process = Start(program)
+        Assert.True(WaitFor(Function()
+                                Try
+                                    RemotingPeer.Send(portName, "OpenCheck")
+                                    Return True
+                                Catch ex As Exception
+                                    Return False
+                                End Try
+                            End Function), program & " does not serve " & portName)
+        Return started
+    End Function
+
     ''' <summary>Runs a program to its end.</summary>
     Public Sub Run(program As String, Optional arguments As String = "")
         Dim running As Process = Start(program, arguments)
@@ -84,6 +132,7 @@ Public Class Programs
             .UseShellExecute = False}
         info.EnvironmentVariables("HOME") = Home
         info.EnvironmentVariables("MONO_IOMAP") = "all"
+        info.EnvironmentVariables("MONO_PATH") = BinFolder
         Dim started As Process = Process.Start(info)
         Me.Started.Add(started)
         Return started

@@ -32,6 +32,6 @@ namespace ClearMC.ClearMC_Remoting
 
     public enum RemotingChannelType
     {
-        HTTP, TCP, IPC
+        HTTP, TCP, IPC, TCPTextMessage, TCPBinary, Both
     }
 }

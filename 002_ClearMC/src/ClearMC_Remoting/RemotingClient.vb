@@ -29,7 +29,8 @@ Namespace ClearMC_Remoting
 
                 If channelType = RemotingChannelType.http OrElse channelType = RemotingChannelType.tcp Then
                 ElseIf channelType = RemotingChannelType.ipc Then
-                    _remotingChannel = New IpcClientChannel
+                    ' A name of its own: on Mono the server's channel already holds the default.
+                    _remotingChannel = New IpcClientChannel(New Hashtable From {{"name", "ipc client"}}, Nothing)
                 End If
                 ChannelServices.RegisterChannel(_remotingChannel, False)
                 ' GetObject only builds a proxy and contacts nothing yet. An absent server shows

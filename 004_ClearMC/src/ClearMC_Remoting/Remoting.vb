@@ -43,7 +43,8 @@ Namespace ClearMC_Remoting
                         _remotingChannel = New Channels.Tcp.TcpClientChannel
 
                     ElseIf channelType = RemotingChannelType.IPC Then
-                        _remotingChannel = New Channels.Ipc.IpcClientChannel
+                        ' A name of its own: on Mono the server's channel already holds the default.
+                        _remotingChannel = New Channels.Ipc.IpcClientChannel(New Hashtable From {{"name", "ipc client"}}, Nothing)
 
                     End If
 

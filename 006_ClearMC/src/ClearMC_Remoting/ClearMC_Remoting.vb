@@ -50,7 +50,8 @@ Namespace ClearMC_Remoting
                     ' TCPチャンネルを作成する
                     _remotingChannel = New System.Runtime.Remoting.Channels.Tcp.TcpClientChannel()
                 ElseIf channelType = RemotingChannelType.IPC Then
-                    _remotingChannel = New System.Runtime.Remoting.Channels.Ipc.IpcClientChannel()
+                    ' A name of its own: on Mono the server's channel already holds the default.
+                    _remotingChannel = New System.Runtime.Remoting.Channels.Ipc.IpcClientChannel(New Hashtable From {{"name", "ipc client"}}, Nothing)
                 End If
 
                 ' チャンネルの登録
