@@ -83,3 +83,98 @@ Public Class MainProgramCheckingTests
         End Using
     End Sub
 End Class
+
+''' <summary>ClearMC.exe used from its tray icon.</summary>
+Public Class MainProgramTrayTests
+    Implements IDisposable
+
+    Private ReadOnly Programs As New Programs
+    Private ReadOnly Desktop As New Desktop
+
+    Public Sub New()
+        MailServer.Clear()
+        Programs.PrepareData()
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "600"}})
+        Programs.FirstRun()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Desktop.Dispose()
+        Programs.Dispose()
+    End Sub
+
+    ''' <summary>On Mono a process serves one IPC port: each closing program is heard in turn.</summary>
+    <Theory>
+    <InlineData("ClearMailCheckerView", "ClearMViewClose")>
+    <InlineData("ClearMailCheckerPopup", "ClearMPopupClose")>
+    <InlineData("ClearMailCheckerSetting", "ClearMSettingClose")>
+    Public Sub CloseTellsTheOtherProgramsToCloseThenExits(portName As String, command As String)
+        Using other As New RemotingPeer(portName)
+            Dim main As Process = Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+            Desktop.ClickTrayIcon(3)
+            Desktop.XDoTool("key Up Return")
+            Assert.True(main.WaitForExit(30000))
+            Assert.Equal({command}, RemotingPeer.Received())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheMiddleClickChecksAllAccounts()
+        Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+        MailServer.DeliverMail("sender@example.com", "一通目")
+        Desktop.ClickTrayIcon(2)
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 1))
+    End Sub
+
+    <Fact>
+    Public Sub AnEndedTrialStopsChecking()
+        Dim userConfig As String = Directory.GetFiles(Path.Combine(Programs.Home, ".local"), "user.config", SearchOption.AllDirectories).Single()
+        Dim ended As String = Programs.Encrypt(New Date(2020, 1, 1).ToString())
+        File.WriteAllText(userConfig, Text.RegularExpressions.Regex.Replace(File.ReadAllText(userConfig),
+            "(<setting name=""TrialStartDate"" serializeAs=""String"">\s*<value>)[^<]*(</value>)", "${1}" & ended & "${2}"))
+        Programs.Start("ClearMC.exe")
+        Assert.True(Desktop.KeysTo("^Clear MailChecker$", "Return"))
+
+        MailServer.DeliverMail("sender@example.com", "一通目")
+        Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerMain", "MailCheckStart0"))
+        RemotingPeer.Send("ClearMailCheckerMain", "MailCheckAllStart")
+        Threading.Thread.Sleep(5000)
+        Assert.Equal(0L, Programs.MailCount())
+    End Sub
+End Class
+
+''' <summary>What ClearMC.exe's Form1 does with the commands it receives, in this process.</summary>
+Public Class MainProgramCommandTests
+
+    <Fact>
+    Public Sub CommandsChangeTheTrayTooltip()
+        Dim program As Reflection.Assembly = Reflection.Assembly.LoadFrom(Path.Combine(Programs.BinFolder, "ClearMC.exe"))
+        ' Form1 reads what arrives through its RemotingServer; this process publishes the queue
+        ' already, so the server is given a channel of its own without publishing it again.
+        Dim server As Type = program.GetType("ClearMC.ClearMC_Remoting.RemotingServer")
+        Dim field = Function(name As String) server.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim channel As New Runtime.Remoting.Channels.Ipc.IpcServerChannel(New Hashtable From {{"portName", "ClearMailCheckerTest" & Guid.NewGuid().ToString("N")}}, Nothing)
+        field("_remotingChannel").SetValue(Nothing, channel)
+        field("_remotingObject").SetValue(Nothing, New ClearMC.ClearMC_Remoting.RemotingCommon)
+        Try
+            Using form As Windows.Forms.Form = DirectCast(Activator.CreateInstance(program.GetType("ClearMC.Form1")), Windows.Forms.Form)
+                Dim tooltip = Function(command As String)
+                                  Call (New ClearMC.ClearMC_Remoting.RemotingCommon).AddData(command)
+                                  form.GetType().GetMethod("remotingReceiveTimer_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {Nothing, EventArgs.Empty})
+                                  Return DirectCast(form.GetType().GetProperty("NotifyIcon1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), Windows.Forms.NotifyIcon).Text
+                              End Function
+                Assert.Equal("接続エラー", tooltip("MailChecKBadEnd"))
+                Assert.Equal("3通の新着メールがあります", tooltip("PoPup3"))
+                Assert.Equal("新着メールはありません", tooltip("CheckAll"))
+                form.GetType().GetMethod("statusIcon").Invoke(form, {1})
+                Assert.Equal("新着メールはありません", tooltip("MailCheckNomail"))
+                Assert.False(form.Visible)
+                tooltip("AboutBoxShow")
+                Assert.True(form.Visible)
+            End Using
+        Finally
+            field("_remotingChannel").SetValue(Nothing, Nothing)
+            channel.StopListening(Nothing)
+        End Try
+    End Sub
+End Class

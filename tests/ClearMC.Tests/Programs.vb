@@ -110,14 +110,7 @@ Public Class Programs
     ''' <summary>Starts a program and waits until its remoting server takes commands.</summary>
     Public Function StartServing(program As String, portName As String) As Process
         Dim started As Process = Start(program)
-        Assert.True(WaitFor(Function()
-                                Try
-                                    RemotingPeer.Send(portName, "OpenCheck")
-                                    Return True
-                                Catch ex As Exception
-                                    Return False
-                                End Try
-                            End Function), program & " does not serve " & portName)
+        Assert.True(RemotingPeer.SendWhenServed(portName, "OpenCheck"), program & " does not serve " & portName)
         Return started
     End Function
 

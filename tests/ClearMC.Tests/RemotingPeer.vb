@@ -38,6 +38,18 @@ Public Class RemotingPeer
         Return found
     End Function
 
+    ''' <summary>Sends a command once the port name is served; False when it is not, in time.</summary>
+    Public Shared Function SendWhenServed(portName As String, command As String) As Boolean
+        Return Programs.WaitFor(Function()
+                                    Try
+                                        Send(portName, command)
+                                        Return True
+                                    Catch ex As Runtime.Remoting.RemotingException
+                                        Return False
+                                    End Try
+                                End Function)
+    End Function
+
     ''' <summary>Sends a command to the program serving the port name.</summary>
     Public Shared Sub Send(portName As String, command As String)
         Dim client As New IpcClientChannel(New Hashtable From {{"name", "test client " & Guid.NewGuid().ToString("N")}}, Nothing)

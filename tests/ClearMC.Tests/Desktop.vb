@@ -1,0 +1,47 @@
+''' <summary>
+''' The desktop the tests run on (xvfb-run's display): a system tray from Debian's trayer for
+''' the programs' tray icons, and xdotool for the mouse and the keys.
+''' </summary>
+Public Class Desktop
+    Implements IDisposable
+
+    Private ReadOnly Tray As Process
+
+    ''' <summary>Starts a tray at the screen's top right.</summary>
+    Public Sub New()
+        Tray = Process.Start(New ProcessStartInfo("trayer", "--edge top --align right --widthtype pixel --width 120 --height 24 --transparent false") With {.UseShellExecute = False})
+        Threading.Thread.Sleep(1000)
+    End Sub
+
+    Public Shared Function XDoTool(arguments As String) As String
+        Dim info As New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using tool As Process = Process.Start(info)
+            Dim output As String = tool.StandardOutput.ReadToEnd()
+            tool.WaitForExit()
+            Return output.Trim()
+        End Using
+    End Function
+
+    ''' <summary>Clicks the tray icon of the one program in the tray (1 left, 2 middle, 3 right).</summary>
+    Public Sub ClickTrayIcon(button As Integer)
+        Dim width As Integer = CInt(XDoTool("getdisplaygeometry").Split(" "c)(0))
+        XDoTool("mousemove " & (width - 12) & " 12 click " & button)
+        Threading.Thread.Sleep(1000)
+    End Sub
+
+    ''' <summary>Waits for a window whose title matches, then types the keys to it.</summary>
+    Public Shared Function KeysTo(title As String, keys As String) As Boolean
+        Dim window As String = ""
+        If Not Programs.WaitFor(Function()
+                                    window = XDoTool("search --name """ & title & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
+                                    Return window IsNot Nothing
+                                End Function) Then Return False
+        XDoTool("windowfocus " & window)
+        XDoTool("key --window " & window & " " & keys)
+        Return True
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Tray.HasExited Then Tray.Kill()
+    End Sub
+End Class
