@@ -100,8 +100,8 @@ Public Class Programs
     ''' </summary>
     Public Sub FirstRun()
         Dim first As Process = Start("ClearMC.exe")
-        Assert.True(WaitFor(Function() Directory.Exists(Path.Combine(Home, ".local")) AndAlso
-                                Directory.GetFiles(Path.Combine(Home, ".local"), "user.config", SearchOption.AllDirectories).Any()))
+        ' Form1_Load makes the mail folder after it has saved the user settings.
+        Assert.True(WaitFor(Function() Directory.Exists(Path.Combine(DataFolder, "ReceivedMailData"))))
         Threading.Thread.Sleep(1000)
         first.Kill()
         first.WaitForExit()
