@@ -29,16 +29,21 @@ Public Class Desktop
         Threading.Thread.Sleep(1000)
     End Sub
 
-    ''' <summary>Waits for a window whose title matches, then types the keys to it.</summary>
+    ''' <summary>The shown window whose title matches, or Nothing.</summary>
+    Public Shared Function ShownWindow(title As String) As String
+        Return XDoTool("search --onlyvisible --name """ & title & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
+    End Function
+
+    ''' <summary>Waits for a shown window whose title matches, types the keys to it and waits for it to go.</summary>
     Public Shared Function KeysTo(title As String, keys As String) As Boolean
-        Dim window As String = ""
+        Dim window As String = Nothing
         If Not Programs.WaitFor(Function()
-                                    window = XDoTool("search --name """ & title & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
+                                    window = ShownWindow(title)
                                     Return window IsNot Nothing
                                 End Function) Then Return False
         XDoTool("windowfocus " & window)
         XDoTool("key --window " & window & " " & keys)
-        Return True
+        Return Programs.WaitFor(Function() ShownWindow(title) Is Nothing)
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
