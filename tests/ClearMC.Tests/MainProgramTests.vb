@@ -119,11 +119,16 @@ Public Class MainProgramTrayTests
     End Sub
 
     <Fact>
-    Public Sub TheMiddleClickChecksAllAccounts()
+    Public Sub TheMiddleClickAndTheMenusMailCheckCheckAllAccounts()
         Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
         MailServer.DeliverMail("sender@example.com", "一通目")
         Desktop.ClickTrayIcon(2)
         Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 1))
+
+        MailServer.DeliverMail("sender@example.com", "二通目")
+        Desktop.ClickTrayIcon(3)
+        Desktop.XDoTool("key Down Return")
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 2))
     End Sub
 
     <Fact>
