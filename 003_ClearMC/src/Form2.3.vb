@@ -41,8 +41,8 @@ Partial Public Class Form2
             If MusicStartSw = -1 Then
                 MusicStartSw = 1
                 Dim ret As Int32
-                ret = mciSendString("stop " & aliasName, vbNullString, 0, IntPtr.Zero)
-                ret = mciSendString("close " & aliasName, vbNullString, 0, IntPtr.Zero)
+                ret = mciSendString("stop " & aliasName, Nothing, 0, IntPtr.Zero)
+                ret = mciSendString("close " & aliasName, Nothing, 0, IntPtr.Zero)
             End If
         Catch
             '処理なし
@@ -542,17 +542,17 @@ Partial Public Class Form2
 
             ' Stop and close come before open so the same alias can be opened again. The path is
             ' quoted so names with spaces work.
-            ret = mciSendString("stop " & aliasName, vbNullString, 0, IntPtr.Zero)
+            ret = mciSendString("stop " & aliasName, Nothing, 0, IntPtr.Zero)
 
-            ret = mciSendString("close " & aliasName, vbNullString, 0, IntPtr.Zero)
-            ret = mciSendString("open """ & wkWavFile & """ alias " & aliasName, vbNullString, 0, IntPtr.Zero)
+            ret = mciSendString("close " & aliasName, Nothing, 0, IntPtr.Zero)
+            ret = mciSendString("open """ & wkWavFile & """ alias " & aliasName, Nothing, 0, IntPtr.Zero)
             ' A nonzero MCI result means the file did not open. This returns without a message.
             If ret <> 0 Then Exit Sub
 
             ' If either position is blank, the whole file plays directly. If both are set, the
             ' worker plays the range, with the flag reset to 0 before it starts.
             If txtSoundStartPos.Text = "" Or txtSoundEndPos.Text = "" Then
-                ret = mciSendString("play " & aliasName, vbNullString, 0, IntPtr.Zero)
+                ret = mciSendString("play " & aliasName, Nothing, 0, IntPtr.Zero)
             Else
                 MusicStartSw = 0
                 BackgroundWorker1.RunWorkerAsync()
@@ -570,8 +570,8 @@ Partial Public Class Form2
         ' Stop and close are sent whether or not anything is open. Their results are ignored.
         Dim ret As Int32
         MusicStartSw = 1
-        ret = mciSendString("stop " & aliasName, vbNullString, 0, IntPtr.Zero)
-        ret = mciSendString("close " & aliasName, vbNullString, 0, IntPtr.Zero)
+        ret = mciSendString("stop " & aliasName, Nothing, 0, IntPtr.Zero)
+        ret = mciSendString("close " & aliasName, Nothing, 0, IntPtr.Zero)
     End Sub
 
 End Class

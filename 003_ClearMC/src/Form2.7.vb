@@ -587,31 +587,27 @@ Friend Module mdlEncryption
     End Function
 
     Private Function Encryptor() As System.Security.Cryptography.ICryptoTransform
-        If mEncryptor Is Nothing Then
-            mEncryptor = CryptoProvider.CreateEncryptor()
-        End If
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
+        mEncryptor = CryptoProvider.CreateEncryptor()
         Return mEncryptor
     End Function
 
     Private Function EncryptorLicence() As System.Security.Cryptography.ICryptoTransform
-        If mEncryptorLicence Is Nothing Then
-            mEncryptorLicence = CryptoProviderLicence.CreateEncryptor()
-        End If
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
+        mEncryptorLicence = CryptoProviderLicence.CreateEncryptor()
         Return mEncryptorLicence
     End Function
 
 
     Private Function Decryptor() As System.Security.Cryptography.ICryptoTransform
-        If mDecryptor Is Nothing Then
-            mDecryptor = CryptoProvider.CreateDecryptor()
-        End If
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
+        mDecryptor = CryptoProvider.CreateDecryptor()
         Return mDecryptor
     End Function
 
     Private Function DecryptorLicence() As System.Security.Cryptography.ICryptoTransform
-        If mDecryptorLicence Is Nothing Then
-            mDecryptorLicence = CryptoProviderLicence.CreateDecryptor()
-        End If
+        ' A new transform each call: Mono's keeps its chaining state after the final block.
+        mDecryptorLicence = CryptoProviderLicence.CreateDecryptor()
         Return mDecryptorLicence
 
     End Function
@@ -623,8 +619,9 @@ Friend Module mdlEncryption
         Dim ret As Byte() = New Byte((newSize) - 1) {}
         Dim keyPos As Integer = 0
         If data.Length <= newSize Then
-            For i As Integer = 0 To data.Length - 1
-                ret(i) = data(i)
+            ' The key is repeated to fill: a block of zeros is a weak DES key Mono refuses.
+            For i As Integer = 0 To newSize - 1
+                ret(i) = data(i Mod data.Length)
             Next
         Else
             For i As Integer = 0 To data.Length - 1
