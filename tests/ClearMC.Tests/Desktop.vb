@@ -29,12 +29,16 @@ Public Class Desktop
         Threading.Thread.Sleep(1000)
     End Sub
 
-    ''' <summary>The shown window whose title matches, or Nothing.</summary>
+    ''' <summary>
+    ''' The shown window with the title, or Nothing. Titles are compared here: xdotool's own
+    ''' search does not match the Japanese ones that Mono sets.
+    ''' </summary>
     Public Shared Function ShownWindow(title As String) As String
-        Return XDoTool("search --onlyvisible --name """ & title & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
+        Return XDoTool("search --onlyvisible --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).
+            FirstOrDefault(Function(window) XDoTool("getwindowname " & window) = title)
     End Function
 
-    ''' <summary>Waits for a shown window whose title matches, types the keys to it and waits for it to go.</summary>
+    ''' <summary>Waits for a shown window with the title, types the keys to it and waits for it to go.</summary>
     Public Shared Function KeysTo(title As String, keys As String) As Boolean
         Dim window As String = Nothing
         If Not Programs.WaitFor(Function()

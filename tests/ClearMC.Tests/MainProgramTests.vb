@@ -133,12 +133,12 @@ Public Class MainProgramTrayTests
 
     <Fact>
     Public Sub AnEndedTrialStopsChecking()
-        Dim userConfig As String = Directory.GetFiles(Path.Combine(Programs.Home, ".local"), "user.config", SearchOption.AllDirectories).Single()
+        Dim userConfig As String = Directory.GetFiles(Path.Combine(Programs.Home, ".local"), "user.config", SearchOption.AllDirectories).Single(Function(file) file.Contains("ClearMC.exe_"))
         Dim ended As String = Programs.Encrypt(New Date(2020, 1, 1).ToString())
         File.WriteAllText(userConfig, Text.RegularExpressions.Regex.Replace(File.ReadAllText(userConfig),
             "(<setting name=""TrialStartDate"" serializeAs=""String"">\s*<value>)[^<]*(</value>)", "${1}" & ended & "${2}"))
         Programs.Start("ClearMC.exe")
-        Assert.True(Desktop.KeysTo("^Clear MailChecker$", "Return"))
+        Assert.True(Desktop.KeysTo("Clear MailChecker", "Return"))
 
         MailServer.DeliverMail("sender@example.com", "一通目")
         Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerMain", "MailCheckStart0"))

@@ -9,7 +9,6 @@ Public Class Programs
     Public Shared ReadOnly BinFolder As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Programs).Assembly.CodeBase).LocalPath), "..", "..", "..", "bin"))
 
     Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "clearmc-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly Started As New List(Of Process)
 
     Public Sub New()
         Directory.CreateDirectory(Home)
@@ -99,12 +98,27 @@ Public Class Programs
     ''' it once its user settings are saved: later starts are as a user's everyday start.
     ''' </summary>
     Public Sub FirstRun()
-        Dim first As Process = Start("ClearMC.exe")
+        Start("ClearMC.exe")
         ' Form1_Load makes the mail folder after it has saved the user settings.
         Assert.True(WaitFor(Function() Directory.Exists(Path.Combine(DataFolder, "ReceivedMailData"))))
         Threading.Thread.Sleep(1000)
-        first.Kill()
-        first.WaitForExit()
+        EndAll()
+    End Sub
+
+    ''' <summary>Ends every process running with this home folder: the programs and what they started.</summary>
+    Public Sub EndAll()
+        For Each folder As String In Directory.GetDirectories("/proc")
+            Dim running As Process = Nothing
+            Try
+                If Not File.ReadAllText(Path.Combine(folder, "environ")).Contains("HOME=" & Home & vbNullChar) Then Continue For
+                running = Process.GetProcessById(CInt(Path.GetFileName(folder)))
+                running.Kill()
+                running.WaitForExit(5000)
+            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException OrElse
+                                       TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException OrElse
+                                       TypeOf ex Is InvalidCastException OrElse TypeOf ex Is ComponentModel.Win32Exception
+            End Try
+        Next
     End Sub
 
     ''' <summary>Starts a program and waits until its remoting server takes commands.</summary>
@@ -126,9 +140,7 @@ Public Class Programs
         info.EnvironmentVariables("HOME") = Home
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         info.EnvironmentVariables("MONO_PATH") = BinFolder
-        Dim started As Process = Process.Start(info)
-        Me.Started.Add(started)
-        Return started
+        Return Process.Start(info)
     End Function
 
     ''' <summary>Waits up to the given seconds for a condition; True when it came.</summary>
@@ -142,10 +154,7 @@ Public Class Programs
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each running As Process In Started
-            If Not running.HasExited Then running.Kill()
-            running.WaitForExit(5000)
-        Next
+        EndAll()
         Try
             Directory.Delete(Home, True)
         Catch

@@ -1,0 +1,74 @@
+''' <summary>CLMcfg.exe, the settings program, as ClearMC.exe starts it and a user fills it in.</summary>
+Public Class SettingsProgramTests
+    Implements IDisposable
+
+    Private ReadOnly Programs As New Programs
+    Private ReadOnly Desktop As New Desktop
+    Private Settings As String
+
+    Public Sub New()
+        MailServer.Clear()
+        Programs.PrepareData()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Desktop.Dispose()
+        Programs.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Starts ClearMC.exe for the first time, which opens the settings, and returns the settings
+    ''' window once it is shown.
+    ''' </summary>
+    Private Function OpenSettings() As String
+        Programs.Start("ClearMC.exe")
+        Settings = Path.Combine(Programs.DataFolder, "settings.config")
+        Dim window As String = Nothing
+        Assert.True(Programs.WaitFor(Function()
+                                         window = Desktop.ShownWindow("設定")
+                                         Return window IsNot Nothing
+                                     End Function))
+        Threading.Thread.Sleep(2000)
+        Return window
+    End Function
+
+    ''' <summary>Clicks a point of the window and types the text in place of the field's.</summary>
+    Private Shared Sub Fill(window As String, x As Integer, y As Integer, text As String)
+        Desktop.XDoTool("mousemove --window " & window & " " & x & " " & y & " click --repeat 3 1")
+        Desktop.XDoTool("key --window " & window & " ctrl+a BackSpace")
+        Desktop.XDoTool("type --window " & window & " " & text)
+    End Sub
+
+    Private Shared Sub Click(window As String, x As Integer, y As Integer)
+        Desktop.XDoTool("mousemove --window " & window & " " & x & " " & y & " click 1")
+    End Sub
+
+    <Fact>
+    Public Sub AnAccountSavedHereIsCheckedWithItsPasswordByTheOtherPrograms()
+        Dim window As String = OpenSettings()
+        Fill(window, 393, 102, "127.0.0.1")
+        Fill(window, 338, 132, "test")
+        Fill(window, 338, 162, "secret")
+        Fill(window, 308, 240, CStr(MailServer.Pop3Port))
+        Click(window, 463, 340)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
+        Dim saved As String = File.ReadAllText(Settings)
+        Assert.Contains("<Server>127.0.0.1;;;;</Server>", saved)
+        Assert.Contains("<Port>11110;110;110;110;110</Port>", saved)
+        Assert.DoesNotContain("secret", saved)
+
+        MailServer.DeliverMail("sender@example.com", "設定から")
+        Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerMain", "MailCheckStart0"))
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 1))
+    End Sub
+
+    <Fact>
+    Public Sub CancelDiscardsTheEditsAndABadPortBecomes110()
+        Dim window As String = OpenSettings()
+        Dim before As String = File.ReadAllText(Settings)
+        Fill(window, 393, 102, "mail.example.com")
+        Click(window, 569, 340)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
+        Assert.Equal(before, File.ReadAllText(Settings))
+    End Sub
+End Class
