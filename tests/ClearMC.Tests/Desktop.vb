@@ -10,7 +10,7 @@ Public Class Desktop
     ''' <summary>Starts a tray at the screen's top right.</summary>
     Public Sub New()
         Tray = Process.Start(New ProcessStartInfo("trayer", "--edge top --align right --widthtype pixel --width 120 --height 24 --transparent false") With {.UseShellExecute = False})
-        Threading.Thread.Sleep(1000)
+        Assert.True(Programs.WaitFor(Function() ShownWindow("panel") IsNot Nothing))
     End Sub
 
     Public Shared Function XDoTool(arguments As String) As String

@@ -122,8 +122,11 @@ Public Class MainProgramTrayTests
     Public Sub TheMiddleClickAndTheMenusMailCheckCheckAllAccounts()
         Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
         MailServer.DeliverMail("sender@example.com", "一通目")
-        Desktop.ClickTrayIcon(2)
-        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 1))
+        ' The icon docks in the tray a moment after the program starts.
+        Assert.True(Programs.WaitFor(Function()
+                                         Desktop.ClickTrayIcon(2)
+                                         Return Programs.WaitFor(Function() Programs.MailCount() = 1, 5)
+                                     End Function))
 
         MailServer.DeliverMail("sender@example.com", "二通目")
         Desktop.ClickTrayIcon(3)

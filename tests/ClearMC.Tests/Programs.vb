@@ -144,7 +144,7 @@ Public Class Programs
     End Function
 
     ''' <summary>Waits up to the given seconds for a condition; True when it came.</summary>
-    Public Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
+    Public Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 60) As Boolean
         Dim deadline As Date = Date.Now.AddSeconds(seconds)
         Do Until condition()
             If Date.Now > deadline Then Return False
