@@ -1,6 +1,7 @@
 /*
  * Stand-in for the Windows calls the programs declare (user32, winmm, shell32), which this
- * machine lacks. Mono's dllmap (app.config) points those Declares here.
+ * machine lacks. The build names it libuser32.dll.so, libwinmm.dll.so and libshell32.dll.so,
+ * where Mono looks for those DLLs: beside the program, or on LD_LIBRARY_PATH.
  *  - AnimateWindow, DestroyIcon: nothing to do; the windows show and close through the
  *    programs' own Show and Close.
  *  - mciSendString: answers as an MCI device would for the commands the programs send (open,

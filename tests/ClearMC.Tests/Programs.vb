@@ -1,6 +1,6 @@
 ''' <summary>
-''' Runs the built programs from bin/ as a user does: under Mono with MONO_IOMAP=all and
-''' MONO_PATH at bin/ (see the README), on the
+''' Runs the built programs from bin/ as a user does: under Mono with MONO_IOMAP=all, and
+''' MONO_PATH and LD_LIBRARY_PATH at bin/ (see the README), on the
 ''' display the tests run under, with a home folder of the test's own.
 ''' </summary>
 Public Class Programs
@@ -140,6 +140,7 @@ Public Class Programs
         info.EnvironmentVariables("HOME") = Home
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         info.EnvironmentVariables("MONO_PATH") = BinFolder
+        info.EnvironmentVariables("LD_LIBRARY_PATH") = BinFolder
         Return Process.Start(info)
     End Function
 
