@@ -141,4 +141,15 @@ Namespace ClearMCDataSetTableAdapters
         Protected Overrides ReadOnly Property SelectCommand As String = "SELECT 管理番号, エンコード, 言語, 表示名, フィルタ FROM T_Encode ORDER BY 管理番号"
         Protected Overrides ReadOnly Property KeyColumn As Integer = 1
     End Class
+
+    ''' <summary>The mail of one account, newest first.</summary>
+    Public Class T_ReceivedMailListTableAdapter
+        Inherits TableAdapter
+        Protected Overrides ReadOnly Property SelectCommand As String = "SELECT * FROM T_ReceivedMailList WHERE アカウント = ? ORDER BY 受信日時 DESC"
+    End Class
+
+    Public Class T_ReceivedMailListAllTableAdapter
+        Inherits TableAdapter
+        Protected Overrides ReadOnly Property SelectCommand As String = "SELECT * FROM T_ReceivedMailList"
+    End Class
 End Namespace

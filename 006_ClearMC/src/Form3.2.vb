@@ -21,7 +21,7 @@ Partial Public Class Form3
             builder.ConnectionString = My.Settings.ClearMCConnectionString
             ' The database always sits in the per-user application data folder, whatever path the
             ' saved connection string held; wkDbFlg is always 0 here.
-            builder.Item("Data Source") = Application.UserAppDataPath & "\ClearMC.mdb"
+            builder.Item("Data Source") = MyApplication.UserAppDataPath & "\ClearMC.mdb"
         Else
         End If
 
@@ -55,7 +55,7 @@ Partial Public Class Form3
             ' to account number, e.g. if account 1 is blank, combo index 1 holds account 2.
             If pubServer(wkAccount) <> "" And PubCheckStop(wkAccount) = False Then
                 cboAccount.Items.Add(pubAccountName(wkAccount))
-                AccountTB.Item(cboAccount.Items.Count() - 1) = wkAccount
+                AccountTB(cboAccount.Items.Count() - 1) = wkAccount
             End If
         Next
         ' With no usable account the combo is empty and setting index 0 throws; that is swallowed

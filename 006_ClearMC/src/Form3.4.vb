@@ -33,7 +33,7 @@ Partial Public Class Form3
         End If
 
         ' 迷惑メール処理 uses these fields, so the connection must be open before it is called.
-        Cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.UserAppDataPath & "\ClearMC.mdb")
+        Cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MyApplication.UserAppDataPath & "\ClearMC.mdb")
         SQLCm = Cn.CreateCommand()
         Cn.Open()
 
@@ -42,7 +42,7 @@ Partial Public Class Form3
             Dim wkUID As String = wkRow.Cells(0).Value '行が選択された時
             wkUID = wkUID.Replace("'", "''")
             Dim wkState As String = wkRow.Cells(6).Value
-            Dim wkFileName As String = Application.UserAppDataPath & "\ReceivedMailData\" & Trim(wkRow.Cells(7).Value) & ".txt"
+            Dim wkFileName As String = MyApplication.UserAppDataPath & "\ReceivedMailData\" & Trim(wkRow.Cells(7).Value) & ".txt"
             Dim wkEncode As String = wkRow.Cells(9).Value
             ' Only state "0" and "1" rows are processed, and each ends as "2"; a row already
             ' marked spam is skipped, so its words are never counted twice.
@@ -230,7 +230,7 @@ Partial Public Class Form3
         If MsgBox("選択されたメールを迷惑メールではないメールとしてマークしますか？", vbQuestion + vbYesNo, "確認") = vbNo Then
             Exit Sub
         End If
-        Cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.UserAppDataPath & "\ClearMC.mdb")
+        Cn = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MyApplication.UserAppDataPath & "\ClearMC.mdb")
         SQLCm = Cn.CreateCommand()
         Cn.Open()
 
@@ -239,7 +239,7 @@ Partial Public Class Form3
             wkUID = wkUID.Replace("'", "''")
 
             Dim wkState As String = wkRow.Cells(6).Value
-            Dim wkFileName As String = Application.UserAppDataPath & "\ReceivedMailData\" & Trim(wkRow.Cells(7).Value) & ".txt"
+            Dim wkFileName As String = MyApplication.UserAppDataPath & "\ReceivedMailData\" & Trim(wkRow.Cells(7).Value) & ".txt"
             Dim wkEncode As String = wkRow.Cells(9).Value
             ' Only state "2" rows are reverted, so counts are lowered only for mails that were
             ' counted as spam.
@@ -388,7 +388,7 @@ Partial Public Class Form3
         Dim wkMailAddress As String
         ' This local connection shadows the field, so the field Cn used by the spam handlers is
         ' left as it is.
-        Dim Cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.UserAppDataPath & "\ClearMC.mdb")
+        Dim Cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MyApplication.UserAppDataPath & "\ClearMC.mdb")
         Dim SQLCm As OleDbCommand = Cn.CreateCommand()
         Cn.Open()
 
@@ -421,7 +421,7 @@ Partial Public Class Form3
             Exit Sub
         End If
         Dim wkMailAddress As String
-        Dim Cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.UserAppDataPath & "\ClearMC.mdb")
+        Dim Cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MyApplication.UserAppDataPath & "\ClearMC.mdb")
         Dim SQLCm As OleDbCommand = Cn.CreateCommand()
         Cn.Open()
 

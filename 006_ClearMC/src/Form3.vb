@@ -79,7 +79,7 @@ Partial Public Class Form3
     ''' The array is Nothing until it is assigned. Reading an element or its Length before then
     ''' throws NullReferenceException.
     ''' </summary>
-    Dim AccountTB() As String
+    Dim AccountTB(4) As String
     ''' <summary>
     ''' OleDbConnection and OleDbCommand instance members are not thread-safe. This connection and
     ''' the command below are shared by the whole form, so use them from one thread at a time. Do

@@ -4,6 +4,7 @@ Module mdlMailCheck
         (ByVal hwnd As Integer, ByVal lpOperation As String, _
         ByVal lpFile As String, ByVal lpParameters As String, _
         ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    Public Const SW_NORMAL As Integer = 1                       'ShellExecuteの通常表示
     Public pop(4) As TKMP.Net.PopClient                         'PopClient
     Public imap(4) As TKMP.Net.ImapClient                       'imapClient
     Public Function TKMPinitialize(Account As Integer) As String        'TKMP初期化

@@ -127,7 +127,8 @@ Namespace TKMP.Net
         End Sub
     End Class
 
-    Public Class PopClient
+    ''' <summary>A POP3 client; PopClient is the name the programs make it by.</summary>
+    Public Class Pop3
         Inherits MailClient
 
         Private ReadOnly Client As MailKit.Net.Pop3.Pop3Client
@@ -164,6 +165,14 @@ Namespace TKMP.Net
                 Return uids.Select(Function(uid, index) New MailData(Client, index, uid)).ToArray()
             End Get
         End Property
+    End Class
+
+    Public Class PopClient
+        Inherits Pop3
+
+        Public Sub New(logon As IPopLogon, address As IPAddress, port As Integer)
+            MyBase.New(logon, address, port)
+        End Sub
     End Class
 
     Public Class ImapClient
