@@ -61,7 +61,7 @@ Public Class MainProgramCheckingTests
 
     <Fact>
     Public Sub CommandsStartTheCheckerForOneOrAllAccounts()
-        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "600"}})
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "300"}})
         Programs.FirstRun()
         Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
         MailServer.DeliverMail("sender@example.com", "一通目")
@@ -74,8 +74,22 @@ Public Class MainProgramCheckingTests
     End Sub
 
     <Fact>
+    Public Sub SettingOpenOpensTheSettingsWhoseClosingRestartsTheInterval()
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "300"}, {"Interval", "3"}})
+        Programs.FirstRun()
+        Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+        MailServer.DeliverMail("sender@example.com", "一通目")
+        RemotingPeer.Send("ClearMailCheckerMain", "SettingOpen")
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") IsNot Nothing))
+        Assert.Equal(0L, Programs.MailCount())
+
+        Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerSetting", "ClearMSettingClose"))
+        Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 1))
+    End Sub
+
+    <Fact>
     Public Sub AGoodEndTellsThePopupToRefresh()
-        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "600"}})
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "300"}})
         Using popup As New RemotingPeer("ClearMailCheckerPopup")
             Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
             RemotingPeer.Send("ClearMailCheckerMain", "MailCheckGoodEnd")
@@ -94,7 +108,7 @@ Public Class MainProgramTrayTests
     Public Sub New()
         MailServer.Clear()
         Programs.PrepareData()
-        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "600"}})
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "300"}})
         Programs.FirstRun()
     End Sub
 
@@ -132,6 +146,21 @@ Public Class MainProgramTrayTests
         Desktop.ClickTrayIcon(3)
         Desktop.XDoTool("key Down Return")
         Assert.True(Programs.WaitFor(Function() Programs.MailCount() = 2))
+    End Sub
+
+    <Fact>
+    Public Sub TheLeftClickAndTheMenuOpenTheViewerWhichClosesOnCommand()
+        Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+        Assert.True(Programs.WaitFor(Function()
+                                         Desktop.ClickTrayIcon(1)
+                                         Return Programs.WaitFor(Function() Desktop.ShownWindow("受信メール一覧") IsNot Nothing, 10)
+                                     End Function))
+        Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerView", "ClearMViewClose"))
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("受信メール一覧") Is Nothing))
+
+        Desktop.ClickTrayIcon(3)
+        Desktop.XDoTool("key Down Down Return")
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("受信メール一覧") IsNot Nothing))
     End Sub
 
     <Fact>

@@ -99,26 +99,39 @@ Public Class Programs
     ''' </summary>
     Public Sub FirstRun()
         Start("ClearMC.exe")
-        ' Form1_Load makes the mail folder after it has saved the user settings.
-        Assert.True(WaitFor(Function() Directory.Exists(Path.Combine(DataFolder, "ReceivedMailData"))))
-        Threading.Thread.Sleep(1000)
+        ' Form1_Load saves the user settings, makes the mail folder and at its end opens the settings.
+        Assert.True(WaitFor(Function() Running().Values.Any(Function(commandLine) commandLine.Contains("CLMcfg.exe"))))
         EndAll()
     End Sub
 
-    ''' <summary>Ends every process running with this home folder: the programs and what they started.</summary>
-    Public Sub EndAll()
+    ''' <summary>The command lines of the processes running with this home folder, by process id.</summary>
+    Private Function Running() As Dictionary(Of Integer, String)
+        Dim found As New Dictionary(Of Integer, String)
         For Each folder As String In Directory.GetDirectories("/proc")
-            Dim running As Process = Nothing
+            Dim id As Integer
+            If Not Integer.TryParse(Path.GetFileName(folder), id) Then Continue For
             Try
-                If Not File.ReadAllText(Path.Combine(folder, "environ")).Contains("HOME=" & Home & vbNullChar) Then Continue For
-                running = Process.GetProcessById(CInt(Path.GetFileName(folder)))
-                running.Kill()
-                running.WaitForExit(5000)
-            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException OrElse
-                                       TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException OrElse
-                                       TypeOf ex Is InvalidCastException OrElse TypeOf ex Is ComponentModel.Win32Exception
+                If File.ReadAllText(Path.Combine(folder, "environ")).Contains("HOME=" & Home & vbNullChar) Then
+                    found(id) = File.ReadAllText(Path.Combine(folder, "cmdline")).Replace(vbNullChar, " ")
+                End If
+            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
             End Try
         Next
+        Return found
+    End Function
+
+    ''' <summary>Ends every process running with this home folder: the programs and what they started.</summary>
+    Public Sub EndAll()
+        Assert.True(WaitFor(Function()
+                                For Each id As Integer In Running().Keys
+                                    Try
+                                        Process.GetProcessById(id).Kill()
+                                    Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is ComponentModel.Win32Exception
+                                    End Try
+                                Next
+                                Threading.Thread.Sleep(500)
+                                Return Running().Count = 0
+                            End Function))
     End Sub
 
     ''' <summary>Starts a program and waits until its remoting server takes commands.</summary>
