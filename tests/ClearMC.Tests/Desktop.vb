@@ -52,5 +52,6 @@ Public Class Desktop
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Tray.HasExited Then Tray.Kill()
+        Tray.WaitForExit(10000)
     End Sub
 End Class
