@@ -164,6 +164,24 @@ Public Class MainProgramTrayTests
     End Sub
 
     <Fact>
+    Public Sub TheLicenceDialogShowsTheTrialAndRefusesAWrongKey()
+        Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+        Desktop.ClickTrayIcon(3)
+        Desktop.XDoTool("key Down Down Down Down Return")
+        Dim dialog As String = Nothing
+        Assert.True(Programs.WaitFor(Function()
+                                         dialog = Desktop.ShownWindow("ライセンス登録")
+                                         Return dialog IsNot Nothing
+                                     End Function))
+        Assert.NotNull(Desktop.ShownWindow("残り30日間、試用できます。"))
+
+        Desktop.XDoTool("mousemove --window " & dialog & " 200 137 click 1")
+        Desktop.XDoTool("type --window " & dialog & " WRONGKEY")
+        Desktop.XDoTool("mousemove --window " & dialog & " 233 180 click 1")
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("登録失敗") IsNot Nothing))
+    End Sub
+
+    <Fact>
     Public Sub AnEndedTrialStopsChecking()
         Dim userConfig As String = Directory.GetFiles(Path.Combine(Programs.Home, ".local"), "user.config", SearchOption.AllDirectories).Single(Function(file) file.Contains("ClearMC.exe_"))
         Dim ended As String = Programs.Encrypt(New Date(2020, 1, 1).ToString())
