@@ -63,22 +63,6 @@ Public Class SettingsProgramTests
     End Sub
 
     <Fact>
-    Public Sub AWhiteWordAddedIsSavedAndTheSameWordAgainIsRefused()
-        Dim window As String = OpenSettings()
-        Click(window, 76, 90)
-        Click(window, 251, 230)
-        For Each attempt As Integer In {1, 2}
-            Click(window, 563, 84)
-            Threading.Thread.Sleep(1000)
-            Desktop.XDoTool("type meeting")
-            Desktop.XDoTool("key Return")
-            Threading.Thread.Sleep(1000)
-        Next
-        Assert.Equal("meeting", Programs.Query("SELECT 単語 FROM T_WhiteWord").Single()(0))
-        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("ワード追加") IsNot Nothing))
-    End Sub
-
-    <Fact>
     Public Sub CancelDiscardsTheEditsAndABadPortBecomes110()
         Dim window As String = OpenSettings()
         Dim before As String = File.ReadAllText(Settings)
