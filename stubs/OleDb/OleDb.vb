@@ -27,12 +27,6 @@ Namespace Global.System.Data.OleDb
             Me.ConnectionString = connectionString
         End Sub
 
-        Public ReadOnly Property State As ConnectionState
-            Get
-                Return If(Sqlite Is Nothing, ConnectionState.Closed, Sqlite.State)
-            End Get
-        End Property
-
         Public Sub Open()
             Dim builder As New DbConnectionStringBuilder With {.ConnectionString = ConnectionString}
             Dim path As String = CStr(builder("Data Source")).Replace("\", "/")
