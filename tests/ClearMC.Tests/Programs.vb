@@ -72,6 +72,14 @@ Public Class Programs
         Return CStr(Encryption.GetMethod("GetEncryptString").Invoke(Nothing, {password}))
     End Function
 
+    ''' <summary>
+    ''' Lays Debian's libmecab where the programs look for MeCab, as the README's start commands
+    ''' do: a file named C:\Program Files\MeCab\bin\libmecab.dll in the working folder.
+    ''' </summary>
+    Public Sub LayMeCab()
+        File.Copy("/usr/lib/x86_64-linux-gnu/libmecab.so.2", Path.Combine(Home, "C:\Program Files\MeCab\bin\libmecab.dll"))
+    End Sub
+
     ''' <summary>Rows of a query on the data folder's ClearMC.mdb.</summary>
     Public Function Query(sql As String) As List(Of Object())
         Dim rows As New List(Of Object())
@@ -149,7 +157,7 @@ Public Class Programs
 
     Public Function Start(program As String, Optional arguments As String = "") As Process
         Dim info As New ProcessStartInfo("mono", """" & Path.Combine(BinFolder, program) & """ " & arguments) With {
-            .UseShellExecute = False}
+            .UseShellExecute = False, .WorkingDirectory = Home}
         info.EnvironmentVariables("HOME") = Home
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         info.EnvironmentVariables("MONO_PATH") = BinFolder
