@@ -120,6 +120,12 @@ Namespace Global.System.Data.OleDb
             End Get
         End Property
 
+        Public ReadOnly Property FieldCount As Integer
+            Get
+                Return Reader.FieldCount
+            End Get
+        End Property
+
         Public Function Read() As Boolean
             Return Reader.Read()
         End Function

@@ -182,6 +182,24 @@ Public Class MainProgramTrayTests
     End Sub
 
     <Fact>
+    Public Sub TheUpdateClosesTheProgramsAndBringsTheDatabaseUpToTheTemplate()
+        Programs.Query("DROP TABLE T_Country")
+        Programs.Query("INSERT INTO T_SafeMailAddress VALUES ('friend@example.com')")
+        Using viewer As New RemotingPeer("ClearMailCheckerView")
+            Dim main As Process = Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+            Desktop.ClickTrayIcon(3)
+            Desktop.XDoTool("key Up Up Up Up Return")
+            Assert.True(Desktop.KeysTo("確認", "Return"))
+            Assert.True(main.WaitForExit(30000))
+            Assert.True(viewer.WaitFor("ClearMViewClose"))
+        End Using
+
+        Assert.True(Programs.WaitFor(Function() Programs.Query("SELECT name FROM sqlite_master WHERE name='T_Country'").Count = 1))
+        Assert.True(Programs.WaitFor(Function() CLng(Programs.Query("SELECT count(*) FROM T_Country").Single()(0)) = 249))
+        Assert.Equal("friend@example.com", Programs.Query("SELECT * FROM T_SafeMailAddress").Single()(0))
+    End Sub
+
+    <Fact>
     Public Sub AnEndedTrialStopsChecking()
         Dim userConfig As String = Directory.GetFiles(Path.Combine(Programs.Home, ".local"), "user.config", SearchOption.AllDirectories).Single(Function(file) file.Contains("ClearMC.exe_"))
         Dim ended As String = Programs.Encrypt(New Date(2020, 1, 1).ToString())
