@@ -23,9 +23,9 @@ Public Class Desktop
     End Function
 
     ''' <summary>Clicks the tray icon of the one program in the tray (1 left, 2 middle, 3 right).</summary>
-    Public Sub ClickTrayIcon(button As Integer)
+    Public Sub ClickTrayIcon(button As Integer, Optional clicks As Integer = 1)
         Dim width As Integer = CInt(XDoTool("getdisplaygeometry").Split(" "c)(0))
-        XDoTool("mousemove " & (width - 12) & " 12 click " & button)
+        XDoTool("mousemove " & (width - 12) & " 12 click --repeat " & clicks & " " & button)
         Threading.Thread.Sleep(1000)
     End Sub
 

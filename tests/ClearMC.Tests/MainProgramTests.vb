@@ -200,6 +200,21 @@ Public Class MainProgramTrayTests
     End Sub
 
     <Fact>
+    Public Sub TheDoubleClickMarksAllReadAndStartsTheMailer()
+        Dim mailer As String = Path.Combine(Programs.Home, "mailer.sh")
+        File.WriteAllText(mailer, "#!/bin/sh" & vbLf & "touch " & mailer & ".started" & vbLf)
+        Process.Start("chmod", "+x " & mailer).WaitForExit()
+        Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "300"}, {"Viewer", "0"}, {"MailerPath", mailer}})
+        Programs.Query("INSERT INTO T_ReceivedMailList (UID, 既読) VALUES ('1', 0)")
+        Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+        Assert.True(Programs.WaitFor(Function()
+                                         Desktop.ClickTrayIcon(1, 2)
+                                         Return Programs.WaitFor(Function() File.Exists(mailer & ".started"), 5)
+                                     End Function))
+        Assert.Equal("-1", Programs.Query("SELECT 既読 FROM T_ReceivedMailList").Single()(0).ToString())
+    End Sub
+
+    <Fact>
     Public Sub AnEndedTrialStopsChecking()
         Dim userConfig As String = Directory.GetFiles(Path.Combine(Programs.Home, ".local"), "user.config", SearchOption.AllDirectories).Single(Function(file) file.Contains("ClearMC.exe_"))
         Dim ended As String = Programs.Encrypt(New Date(2020, 1, 1).ToString())
