@@ -429,7 +429,7 @@ Module mdlKankyo
     ''' </summary>
     Public Function GetAppPath() As String
         Return System.IO.Path.GetDirectoryName( _
-            System.Reflection.Assembly.GetExecutingAssembly().Location)
+            System.Reflection.Assembly.GetExecutingAssembly().Location.Replace("\", IO.Path.DirectorySeparatorChar))
     End Function
 
     ''' <summary>

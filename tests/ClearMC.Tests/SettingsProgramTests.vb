@@ -71,4 +71,26 @@ Public Class SettingsProgramTests
         Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
         Assert.Equal(before, File.ReadAllText(Settings))
     End Sub
+
+    ''' <summary>
+    ''' The startup shortcut goes to the startup folder Mono reports, which is none: the code's
+    ''' "\ClearMC.lnk" is then /ClearMC.lnk.
+    ''' </summary>
+    <Fact>
+    Public Sub TheStartupButtonMakesAndRemovesTheShortcutToTheMainProgram()
+        Const Shortcut As String = "/ClearMC.lnk"
+        File.Delete(Shortcut)
+        Try
+            Dim window As String = OpenSettings()
+            Click(window, 60, 74)
+            Click(window, 252, 285)
+            Assert.True(Desktop.KeysTo("スタートアップ登録", "Return"))
+            Assert.Contains("Exec=mono """ & Path.Combine(Programs.BinFolder, "ClearMC.exe") & """", File.ReadAllText(Shortcut))
+
+            Click(window, 252, 285)
+            Assert.True(Programs.WaitFor(Function() Not File.Exists(Shortcut)))
+        Finally
+            File.Delete(Shortcut)
+        End Try
+    End Sub
 End Class
