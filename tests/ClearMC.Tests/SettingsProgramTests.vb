@@ -72,6 +72,33 @@ Public Class SettingsProgramTests
         Assert.Equal(before, File.ReadAllText(Settings))
     End Sub
 
+    ''' <summary>How many shown windows have the title: the test button's dialog shares its title.</summary>
+    Private Shared Function Windows(title As String) As Integer
+        Return Desktop.XDoTool("search --onlyvisible --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).
+            Count(Function(window) Desktop.XDoTool("getwindowname " & window) = title)
+    End Function
+
+    <Fact>
+    Public Sub TheConnectionTestLogsOnOrShowsTheServersAnswer()
+        Dim window As String = OpenSettings()
+        Fill(window, 393, 102, "127.0.0.1")
+        Fill(window, 338, 132, "test")
+        Fill(window, 338, 162, "secret")
+        Fill(window, 308, 240, CStr(MailServer.Pop3Port))
+        Click(window, 507, 159)
+        Assert.True(Programs.WaitFor(Function() Windows("接続テスト") = 2))
+        Desktop.XDoTool("key Return")
+        Assert.True(Programs.WaitFor(Function() Windows("接続テスト") = 1))
+
+        Fill(window, 338, 162, "wrong")
+        Click(window, 507, 159)
+        Threading.Thread.Sleep(3000)
+        Assert.Equal(1, Windows("接続テスト"))
+        Desktop.XDoTool("key Return")
+        ' After the failure, a box titled with the program's name shows what the server answered.
+        Assert.True(Programs.WaitFor(Function() Windows("CLMcfg") = 1))
+    End Sub
+
     ''' <summary>
     ''' The startup shortcut goes to the startup folder Mono reports, which is none: the code's
     ''' "\ClearMC.lnk" is then /ClearMC.lnk.
