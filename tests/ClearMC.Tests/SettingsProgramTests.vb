@@ -99,6 +99,20 @@ Public Class SettingsProgramTests
         Assert.True(Programs.WaitFor(Function() Windows("CLMcfg") = 1))
     End Sub
 
+    <Fact>
+    Public Sub TheWordFilterStaysOnWhereMeCabIsAndTurnsOnReceivingTheWholeMail()
+        Programs.LayMeCab()
+        Dim window As String = OpenSettings()
+        Click(window, 76, 90)
+        Click(window, 491, 280)
+        Assert.True(Desktop.KeysTo("確認", "Return"))
+        Click(window, 463, 340)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
+        Dim saved As String = File.ReadAllText(Settings)
+        Assert.Contains("<FilterWord>True;False;False;False;False</FilterWord>", saved)
+        Assert.Contains("<AllReceive>true</AllReceive>", saved)
+    End Sub
+
     ''' <summary>
     ''' The startup shortcut goes to the startup folder Mono reports, which is none: the code's
     ''' "\ClearMC.lnk" is then /ClearMC.lnk.
