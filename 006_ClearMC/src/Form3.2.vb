@@ -95,7 +95,7 @@ Partial Public Class Form3
             プレビューウィンドToolStripMenuItem.Checked = True
             Call PreViewShow()
         End If
-        If pubFilterWord(wkAC) = True Then
+        If pubFilterWord(CInt(txtAccount.Text)) = True Then
             トレーニングを行うToolStripMenuItem.Enabled = True
         Else
             トレーニングを行うToolStripMenuItem.Enabled = False
