@@ -214,6 +214,28 @@ Public Class MainProgramTrayTests
         Assert.Equal("-1", Programs.Query("SELECT 既読 FROM T_ReceivedMailList").Single()(0).ToString())
     End Sub
 
+    ''' <summary>
+    ''' The help file is not in the sources: an empty one stands beside the program for this test,
+    ''' and the desktop's opener is a script that notes what it was given.
+    ''' </summary>
+    <Fact>
+    Public Sub HelpOpensTheHelpFileWithTheDesktopsProgram()
+        Dim help As String = Path.Combine(Programs.BinFolder, "ClearMC.chm")
+        Dim opener As String = Path.Combine(Programs.Home, "xdg-open")
+        File.WriteAllText(opener, "#!/bin/sh" & vbLf & "echo ""$1"" > " & opener & ".opened" & vbLf)
+        Process.Start("chmod", "+x " & opener).WaitForExit()
+        File.WriteAllText(help, "")
+        Try
+            Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
+            Desktop.ClickTrayIcon(3)
+            Desktop.XDoTool("key Up Up Return")
+            Assert.True(Programs.WaitFor(Function() File.Exists(opener & ".opened")))
+            Assert.Equal(help, File.ReadAllText(opener & ".opened").Trim())
+        Finally
+            File.Delete(help)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AnEndedTrialStopsChecking()
         Dim userConfig As String = Directory.GetFiles(Path.Combine(Programs.Home, ".local"), "user.config", SearchOption.AllDirectories).Single(Function(file) file.Contains("ClearMC.exe_"))

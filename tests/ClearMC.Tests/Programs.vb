@@ -162,6 +162,8 @@ Public Class Programs
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         info.EnvironmentVariables("MONO_PATH") = BinFolder
         info.EnvironmentVariables("LD_LIBRARY_PATH") = BinFolder
+        ' A program a test lays in the home folder stands before the desktop's own.
+        info.EnvironmentVariables("PATH") = Home & ":" & Environment.GetEnvironmentVariable("PATH")
         Return Process.Start(info)
     End Function
 
