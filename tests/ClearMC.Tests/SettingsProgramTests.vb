@@ -134,4 +134,22 @@ Public Class SettingsProgramTests
             File.Delete(Shortcut)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheCountryListChecksAllButJapanOrNoneAndSavesIt()
+        Dim refused = Function() CLng(Programs.Query("SELECT count(*) FROM T_Country WHERE フィルタ <> 0").Single()(0))
+        Dim countries As Long = CLng(Programs.Query("SELECT count(*) FROM T_Country").Single()(0))
+        Dim window As String = OpenSettings()
+        Click(window, 76, 90)
+        Click(window, 489, 173)
+        ' 国別IP拒否 opens the list; 日本以外チェック or 全て解除, then the list's own close button saves.
+        For Each button As Integer In {273, 385}
+            Click(window, 551, 173)
+            Threading.Thread.Sleep(1000)
+            Click(window, button, 256)
+            Click(window, 565, 318)
+            Assert.True(Programs.WaitFor(Function() refused() = If(button = 273, countries - 1, 0)))
+            Assert.Equal(0L, Programs.Query("SELECT フィルタ FROM T_Country WHERE 国コード='JP'").Single()(0))
+        Next
+    End Sub
 End Class
