@@ -152,4 +152,27 @@ Public Class SettingsProgramTests
             Assert.Equal(0L, Programs.Query("SELECT フィルタ FROM T_Country WHERE 国コード='JP'").Single()(0))
         Next
     End Sub
+
+    <Fact>
+    Public Sub TheEncodingTreeChecksAGroupOrAllButJapaneseAndUnicodeAndSavesIt()
+        Dim refused = Function(group As String) CLng(Programs.Query("SELECT count(*) FROM T_Encode WHERE フィルタ <> 0 AND 言語 " & group).Single()(0))
+        Dim window As String = OpenSettings()
+        Click(window, 76, 90)
+        Click(window, 203, 285)
+        ' エンコード opens the tree; the list's own close button saves it.
+        Click(window, 270, 285)
+        Threading.Thread.Sleep(1000)
+        Click(window, 234, 99)
+        Click(window, 565, 332)
+        Assert.True(Programs.WaitFor(Function() refused("= '中国語 (簡体字)'") = 3))
+        Assert.Equal(0L, refused("<> '中国語 (簡体字)'"))
+
+        Click(window, 270, 285)
+        Threading.Thread.Sleep(1000)
+        Click(window, 270, 291)
+        Click(window, 565, 332)
+        ' 日本以外チェック leaves Japanese and Unicode unchecked.
+        Assert.True(Programs.WaitFor(Function() refused("NOT IN ('日本語', 'Unicode')") = CLng(Programs.Query("SELECT count(*) FROM T_Encode WHERE 言語 NOT IN ('日本語', 'Unicode')").Single()(0))))
+        Assert.Equal(0L, refused("IN ('日本語', 'Unicode')"))
+    End Sub
 End Class
