@@ -5,12 +5,15 @@
 Public Class Desktop
     Implements IDisposable
 
-    Private ReadOnly Tray As Process
+    Private Tray As Process
 
-    ''' <summary>Starts a tray at the screen's top right.</summary>
+    ''' <summary>Starts a tray at the screen's top right; one that does not show is started again.</summary>
     Public Sub New()
-        Tray = Process.Start(New ProcessStartInfo("trayer", "--edge top --align right --widthtype pixel --width 120 --height 24 --transparent false") With {.UseShellExecute = False})
-        Assert.True(Programs.WaitFor(Function() ShownWindow("panel") IsNot Nothing))
+        Assert.True(Programs.WaitFor(Function()
+                                         If Tray IsNot Nothing AndAlso Not Tray.HasExited Then Tray.Kill()
+                                         Tray = Process.Start(New ProcessStartInfo("trayer", "--edge top --align right --widthtype pixel --width 120 --height 24 --transparent false") With {.UseShellExecute = False})
+                                         Return Programs.WaitFor(Function() ShownWindow("panel") IsNot Nothing, 10)
+                                     End Function))
     End Sub
 
     Public Shared Function XDoTool(arguments As String) As String
