@@ -1,7 +1,8 @@
 -- ClearMC.mdb: the database every program opens (an SQLite file; see stubs/OleDb).
 -- The build makes the template from this file; ClearMC.exe copies it into the data folder
 -- when none is there. Column order matters: the programs insert without column lists.
--- Text compares case-insensitively, as in Access; Yes/No columns hold -1 and 0.
+-- Text compares case-insensitively, as in Access; Yes/No columns hold -1 and 0; Double
+-- columns are DOUBLE, since Mono.Data.Sqlite reads REAL as Single.
 
 CREATE TABLE T_ReceivedMailList (
     UID TEXT COLLATE NOCASE,
@@ -31,8 +32,8 @@ CREATE TABLE T_RefusalWord (単語 TEXT COLLATE NOCASE PRIMARY KEY);
 CREATE TABLE T_FilterWord (単語 TEXT COLLATE NOCASE PRIMARY KEY, 出現回数 INTEGER);
 CREATE TABLE T_IndefinableWord (単語 TEXT COLLATE NOCASE PRIMARY KEY, 出現回数 INTEGER);
 CREATE TABLE T_MailBody (単語 TEXT COLLATE NOCASE);
-CREATE TABLE T_IPlist (国コード TEXT COLLATE NOCASE, N REAL, B REAL);
-CREATE TABLE T_IpListUser (N REAL, B REAL);
+CREATE TABLE T_IPlist (国コード TEXT COLLATE NOCASE, N DOUBLE, B DOUBLE);
+CREATE TABLE T_IpListUser (N DOUBLE, B DOUBLE);
 CREATE TABLE T_Country (国コード TEXT COLLATE NOCASE PRIMARY KEY, 国名 TEXT, フィルタ INTEGER);
 CREATE TABLE T_Encode (
     管理番号 INTEGER,

@@ -175,4 +175,31 @@ Public Class SettingsProgramTests
         Assert.True(Programs.WaitFor(Function() refused("NOT IN ('日本語', 'Unicode')") = CLng(Programs.Query("SELECT count(*) FROM T_Encode WHERE 言語 NOT IN ('日本語', 'Unicode')").Single()(0))))
         Assert.Equal(0L, refused("IN ('日本語', 'Unicode')"))
     End Sub
+
+    <Fact>
+    Public Sub AnIpRangeIsAddedListedAndDeletedAndABadAddressRefused()
+        Dim ranges = Function() Programs.Query("SELECT N, B FROM T_IpListUser")
+        Dim window As String = OpenSettings()
+        Click(window, 76, 90)
+        Click(window, 489, 173)
+        Click(window, 551, 203)
+        Threading.Thread.Sleep(1000)
+        Dim range = Sub(parts As String())
+                        For i As Integer = 0 To 7
+                            Fill(window, {224, 264, 304, 344, 408, 448, 487, 526}(i), 85, parts(i))
+                        Next
+                        Click(window, 572, 86)
+                    End Sub
+        range({"192", "168", "10", "0", "192", "168", "10", "255"})
+        Assert.True(Programs.WaitFor(Function() ranges().Count = 1))
+        Assert.Equal({3232238080.0, 3232238335.0}, ranges().Single().Select(Function(value) CDbl(value)))
+
+        range({"192", "168", "10", "0", "192", "168", "10", "999"})
+        Assert.True(Desktop.KeysTo("IPアドレス", "Return"))
+        Assert.Single(ranges())
+
+        Click(window, 220, 145)
+        Click(window, 497, 149)
+        Assert.True(Programs.WaitFor(Function() ranges().Count = 0))
+    End Sub
 End Class
