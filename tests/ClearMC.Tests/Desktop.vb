@@ -41,13 +41,20 @@ Public Class Desktop
             FirstOrDefault(Function(window) XDoTool("getwindowname " & window) = title)
     End Function
 
+    ''' <summary>Waits for a shown window with the title; Nothing when none came.</summary>
+    Public Shared Function WaitForWindow(title As String) As String
+        Dim window As String = Nothing
+        Programs.WaitFor(Function()
+                             window = ShownWindow(title)
+                             Return window IsNot Nothing
+                         End Function)
+        Return window
+    End Function
+
     ''' <summary>Waits for a shown window with the title, types the keys to it and waits for it to go.</summary>
     Public Shared Function KeysTo(title As String, keys As String) As Boolean
-        Dim window As String = Nothing
-        If Not Programs.WaitFor(Function()
-                                    window = ShownWindow(title)
-                                    Return window IsNot Nothing
-                                End Function) Then Return False
+        Dim window As String = WaitForWindow(title)
+        If window Is Nothing Then Return False
         XDoTool("windowfocus " & window)
         XDoTool("key --window " & window & " " & keys)
         Return Programs.WaitFor(Function() ShownWindow(title) Is Nothing)

@@ -168,11 +168,8 @@ Public Class MainProgramTrayTests
         Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
         Desktop.ClickTrayIcon(3)
         Desktop.XDoTool("key Down Down Down Down Return")
-        Dim dialog As String = Nothing
-        Assert.True(Programs.WaitFor(Function()
-                                         dialog = Desktop.ShownWindow("ライセンス登録")
-                                         Return dialog IsNot Nothing
-                                     End Function))
+        Dim dialog As String = Desktop.WaitForWindow("ライセンス登録")
+        Assert.NotNull(dialog)
         Assert.NotNull(Desktop.ShownWindow("残り30日間、試用できます。"))
 
         Desktop.XDoTool("mousemove --window " & dialog & " 200 137 click 1")
@@ -201,15 +198,13 @@ Public Class MainProgramTrayTests
 
     <Fact>
     Public Sub TheDoubleClickMarksAllReadAndStartsTheMailer()
-        Dim mailer As String = Path.Combine(Programs.Home, "mailer.sh")
-        File.WriteAllText(mailer, "#!/bin/sh" & vbLf & "touch " & mailer & ".started" & vbLf)
-        Process.Start("chmod", "+x " & mailer).WaitForExit()
+        Dim mailer As String = Programs.RecordingProgram("mailer.sh")
         Programs.WriteSettings(0, MailServer.Pop3Port, elements:={{"CheckDelay", "300"}, {"Viewer", "0"}, {"MailerPath", mailer}})
         Programs.Query("INSERT INTO T_ReceivedMailList (UID, 既読) VALUES ('1', 0)")
         Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
         Assert.True(Programs.WaitFor(Function()
                                          Desktop.ClickTrayIcon(1, 2)
-                                         Return Programs.WaitFor(Function() File.Exists(mailer & ".started"), 5)
+                                         Return Programs.WaitFor(Function() File.Exists(mailer & ".ran"), 5)
                                      End Function))
         Assert.Equal("-1", Programs.Query("SELECT 既読 FROM T_ReceivedMailList").Single()(0).ToString())
     End Sub
@@ -221,16 +216,14 @@ Public Class MainProgramTrayTests
     <Fact>
     Public Sub HelpOpensTheHelpFileWithTheDesktopsProgram()
         Dim help As String = Path.Combine(Programs.BinFolder, "ClearMC.chm")
-        Dim opener As String = Path.Combine(Programs.Home, "xdg-open")
-        File.WriteAllText(opener, "#!/bin/sh" & vbLf & "echo ""$1"" > " & opener & ".opened" & vbLf)
-        Process.Start("chmod", "+x " & opener).WaitForExit()
+        Dim opener As String = Programs.RecordingProgram("xdg-open")
         File.WriteAllText(help, "")
         Try
             Programs.StartServing("ClearMC.exe", "ClearMailCheckerMain")
             Desktop.ClickTrayIcon(3)
             Desktop.XDoTool("key Up Up Return")
-            Assert.True(Programs.WaitFor(Function() File.Exists(opener & ".opened")))
-            Assert.Equal(help, File.ReadAllText(opener & ".opened").Trim())
+            Assert.True(Programs.WaitFor(Function() File.Exists(opener & ".ran")))
+            Assert.Equal(help, File.ReadAllText(opener & ".ran").Trim())
         Finally
             File.Delete(help)
         End Try

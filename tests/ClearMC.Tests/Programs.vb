@@ -80,6 +80,17 @@ Public Class Programs
         File.Copy("/usr/lib/x86_64-linux-gnu/libmecab.so.2", Path.Combine(Home, "C:\Program Files\MeCab\bin\libmecab.dll"))
     End Sub
 
+    ''' <summary>
+    ''' Lays a program in the home folder (which the programs' PATH puts first) that writes the
+    ''' argument it was given to its own path with ".ran" added; returns its path.
+    ''' </summary>
+    Public Function RecordingProgram(name As String) As String
+        Dim program As String = Path.Combine(Home, name)
+        File.WriteAllText(program, "#!/bin/sh" & vbLf & "echo ""$1"" > " & program & ".ran" & vbLf)
+        Process.Start("chmod", "+x " & program).WaitForExit()
+        Return program
+    End Function
+
     ''' <summary>Rows of a query on the data folder's ClearMC.mdb.</summary>
     Public Function Query(sql As String) As List(Of Object())
         Dim rows As New List(Of Object())

@@ -23,11 +23,8 @@ Public Class SettingsProgramTests
     Private Function OpenSettings() As String
         Programs.Start("ClearMC.exe")
         Settings = Path.Combine(Programs.DataFolder, "settings.config")
-        Dim window As String = Nothing
-        Assert.True(Programs.WaitFor(Function()
-                                         window = Desktop.ShownWindow("設定")
-                                         Return window IsNot Nothing
-                                     End Function))
+        Dim window As String = Desktop.WaitForWindow("設定")
+        Assert.NotNull(window)
         Threading.Thread.Sleep(2000)
         Return window
     End Function
