@@ -348,7 +348,7 @@ lblretry:
     Public Function GetAppPath() As String
         '起動パスを返す
         Return IO.Path.GetDirectoryName(
-            System.Reflection.Assembly.GetExecutingAssembly().Location)
+            System.Reflection.Assembly.GetExecutingAssembly().Location.Replace("\", IO.Path.DirectorySeparatorChar))
     End Function
 
     Public Function GetNotifySound() As String
