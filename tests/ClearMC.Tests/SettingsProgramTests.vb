@@ -173,6 +173,57 @@ Public Class SettingsProgramTests
         Assert.Equal(0L, refused("IN ('日本語', 'Unicode')"))
     End Sub
 
+    ''' <summary>Types the text in place of what a dialog's box holds and presses Return; False when no such dialog came.</summary>
+    Private Shared Function Answer(title As String, text As String) As Boolean
+        Dim dialog As String = Desktop.WaitForWindow(title)
+        If dialog Is Nothing Then Return False
+        Desktop.XDoTool("windowfocus " & dialog)
+        Threading.Thread.Sleep(500)
+        Desktop.XDoTool("key --window " & dialog & " ctrl+a BackSpace")
+        If text <> "" Then Desktop.XDoTool("type --window " & dialog & " " & text)
+        Return Desktop.KeysTo(title, "Return")
+    End Function
+
+    <Theory>
+    <InlineData(240, 230, "T_WhiteWord", "ホワイトワード", "ワード", "ワード")>
+    <InlineData(237, 180, "T_SafeMailAddress", "差出人セーフリスト", "アドレス", "アドレス")>
+    <InlineData(397, 180, "T_RefusalMailAddress", "拒否リスト", "アドレス", "アドレス")>
+    <InlineData(383, 230, "T_RefusalWord", "拒否ワード", "ワード", "アドレス")>
+    Public Sub EachListImportsAddsRenamesDeletesAndExportsItsEntriesAndIgnoresAnEmptyOne(x As Integer, y As Integer, table As String, list As String, kind As String, renaming As String)
+        Dim entries = Function() String.Join(" ", Programs.Query("SELECT * FROM " & table).Select(Function(row) CStr(row(0))).OrderBy(Function(entry) entry))
+        Dim imported As String = Path.Combine(Programs.Home, "imported.txt")
+        Dim exported As String = Path.Combine(Programs.Home, "exported.txt")
+        File.WriteAllLines(imported, {"alpha", "beta"})
+        Dim window As String = OpenSettings()
+        Click(window, 76, 90)
+        Click(window, x, y)
+        Threading.Thread.Sleep(1000)
+
+        Click(window, 563, 244)
+        Assert.True(Answer(list & "取込", imported))
+        Assert.True(Programs.WaitFor(Function() entries() = "alpha beta"))
+        Click(window, 563, 85)
+        Assert.True(Answer("CLMcfg", "gamma"))
+        Assert.True(Programs.WaitFor(Function() entries() = "alpha beta gamma"))
+        Click(window, 563, 85)
+        Assert.True(Answer("CLMcfg", ""))
+
+        ' The first entry is renamed, then deleted under its new name.
+        Click(window, 300, 78)
+        Click(window, 563, 125)
+        Assert.True(Answer(renaming & "名称変更", "delta"))
+        Assert.True(Programs.WaitFor(Function() entries() = "beta delta gamma"))
+        Click(window, 300, 78)
+        Click(window, 563, 165)
+        Assert.True(Desktop.KeysTo(kind & "削除", "Return"))
+        Assert.True(Programs.WaitFor(Function() entries() = "beta gamma"))
+
+        Click(window, 563, 282)
+        Assert.True(Answer(list & "出力", exported))
+        Assert.True(Desktop.KeysTo(kind & "出力", "Return"))
+        Assert.Equal({"beta", "gamma"}, File.ReadAllLines(exported))
+    End Sub
+
     <Fact>
     Public Sub AnIpRangeIsAddedListedAndDeletedAndABadAddressRefused()
         Dim ranges = Function() Programs.Query("SELECT N, B FROM T_IpListUser")
