@@ -228,6 +228,8 @@ Partial Public Class Form2
 
     Private Sub lsvFilterWord2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lsvFilterWord2.SelectedIndexChanged
         '追加 22/12/11
+        ' Removing the selected word leaves no focused item.
+        If lsvFilterWord2.FocusedItem Is Nothing Then Exit Sub
         Dim random As String = lsvFilterWord2.FocusedItem.Text
         Dim lvi As ListViewItem = lsvFilterWord.FindItemWithText(
         random, False, 0, False)

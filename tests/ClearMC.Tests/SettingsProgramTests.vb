@@ -225,6 +225,38 @@ Public Class SettingsProgramTests
     End Sub
 
     <Fact>
+    Public Sub TheLearnedWordsAreListedAddedDeletedAndReset()
+        Dim words = Function(table As String) String.Join(" ", Programs.Query("SELECT 単語, 出現回数 FROM " & table & " ORDER BY 単語").Select(Function(row) row(0) & "=" & row(1)))
+        Programs.Query("INSERT INTO T_FilterWord VALUES ('販売', 2), ('激安', 5)")
+        Programs.Query("INSERT INTO T_IndefinableWord VALUES ('会議', 1)")
+        Dim window As String = OpenSettings()
+        Click(window, 76, 90)
+        Click(window, 548, 280)
+        Threading.Thread.Sleep(1000)
+
+        ' The detected words are listed most frequent first: the first row is deleted.
+        Click(window, 200, 73)
+        Click(window, 256, 297)
+        Assert.True(Desktop.KeysTo("単語削除", "Return"))
+        Assert.True(Programs.WaitFor(Function() words("T_FilterWord") = "販売=2"))
+        Click(window, 196, 297)
+        Assert.True(Answer("単語登録", "sale"))
+        Assert.True(Programs.WaitFor(Function() words("T_FilterWord") = "sale=0 販売=2"))
+
+        ' The only misdetected word is deleted; the program goes on.
+        Click(window, 430, 73)
+        Click(window, 595, 297)
+        Assert.True(Desktop.KeysTo("単語削除", "Return"))
+        Click(window, 536, 297)
+        Assert.True(Answer("単語登録", "memo"))
+        Assert.True(Programs.WaitFor(Function() words("T_IndefinableWord") = "memo=0"))
+
+        Click(window, 207, 336)
+        Assert.True(Desktop.KeysTo("確認", "Return"))
+        Assert.True(Programs.WaitFor(Function() words("T_FilterWord") = "" AndAlso words("T_IndefinableWord") = ""))
+    End Sub
+
+    <Fact>
     Public Sub AnIpRangeIsAddedListedAndDeletedAndABadAddressRefused()
         Dim ranges = Function() Programs.Query("SELECT N, B FROM T_IpListUser")
         Dim window As String = OpenSettings()
