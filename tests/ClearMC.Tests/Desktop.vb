@@ -51,13 +51,16 @@ Public Class Desktop
         Return window
     End Function
 
-    ''' <summary>Waits for a shown window with the title, types the keys to it and waits for it to go.</summary>
+    ''' <summary>
+    ''' Waits for a shown window with the title, types the keys to it and waits for that window to
+    ''' go (a button of the same text may stay).
+    ''' </summary>
     Public Shared Function KeysTo(title As String, keys As String) As Boolean
         Dim window As String = WaitForWindow(title)
         If window Is Nothing Then Return False
         XDoTool("windowfocus " & window)
         XDoTool("key --window " & window & " " & keys)
-        Return Programs.WaitFor(Function() ShownWindow(title) Is Nothing)
+        Return Programs.WaitFor(Function() Not XDoTool("search --onlyvisible --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Contains(window))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -257,6 +257,75 @@ Public Class SettingsProgramTests
     End Sub
 
     <Fact>
+    Public Sub ThePopupSoundEnvironmentAndFilterFieldsAreSavedAndThePopupTestShowsATestMail()
+        Dim sound As String = Path.Combine(Programs.Home, "sound.wav")
+        File.WriteAllBytes(sound, New Byte(99) {})
+        Dim saved As String = Path.Combine(Programs.DataFolder, "ReceivedMailData", "1.txt")
+        Directory.CreateDirectory(Path.GetDirectoryName(saved))
+        File.WriteAllText(saved, "Subject: saved")
+        Dim window As String = OpenSettings()
+
+        ' Sound: a chosen file and its start and end, and no sound for now.
+        Click(window, 60, 58)
+        Click(window, 550, 87)
+        Assert.True(Answer("Open", sound))
+        Fill(window, 280, 115, "1000")
+        Fill(window, 413, 115, "3000")
+        Click(window, 193, 163)
+
+        ' Popup: red, translucent; fade in, centre; no blinking, a title after the sender, closing after 20 seconds.
+        Click(window, 60, 42)
+        Click(window, 234, 190)
+        Click(window, 251, 249)
+        Click(window, 250, 152)
+        Click(window, 287, 198)
+        Click(window, 282, 242)
+        Click(window, 355, 152)
+        Click(window, 190, 194)
+        Click(window, 190, 220)
+        Click(window, 190, 247)
+        Fill(window, 375, 269, "20")
+        Click(window, 553, 121)
+        Assert.NotNull(Desktop.WaitForWindow("件名:テストデータ"))
+        Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerPopup", "ClearMPopupClose"))
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("件名:テストデータ") Is Nothing))
+        ' And the list of all mail in one popup.
+        Click(window, 200, 152)
+        Click(window, 190, 286)
+
+        ' Environment: the whole mail kept; the mailer on a double click; the list kept 10 days, not
+        ' deleted; the saved mail deleted.
+        Click(window, 60, 74)
+        Click(window, 190, 87)
+        Click(window, 258, 199)
+        Fill(window, 390, 226, "/usr/bin/true")
+        Fill(window, 370, 145, "10")
+        Click(window, 189, 145)
+        Click(window, 548, 85)
+        Assert.True(Desktop.KeysTo("確認", "Return"))
+        Assert.True(Desktop.KeysTo("保存メール削除", "Return"))
+        Assert.False(File.Exists(saved))
+
+        ' Spam filter on and deleting on the server, half-width subjects on, spoofing off.
+        Click(window, 76, 90)
+        Click(window, 270, 87)
+        Click(window, 393, 81)
+        Click(window, 333, 288)
+        Click(window, 491, 230)
+
+        Click(window, 463, 340)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
+        Dim xml As String = File.ReadAllText(Settings)
+        For Each element As String In {"<Color>1;1;2;3;4</Color>", "<Opacity>true</Opacity>", "<PopupAct>1</PopupAct>", "<PopupPosition>1</PopupPosition>",
+                                        "<IconBlink>false</IconBlink>", "<Title>true</Title>", "<PopupLoop>false</PopupLoop>", "<PopupWait>20</PopupWait>", "<PopupList>1</PopupList>",
+                                        "<SoundFile>" & sound & ";;;;</SoundFile>", "<SoundStartPos>1000;;;;</SoundStartPos>", "<SoundEndPos>3000;;;;</SoundEndPos>", "<NoSound>true</NoSound>",
+                                        "<AllReceive>true</AllReceive>", "<AutoDelete>false</AutoDelete>", "<Keeping>10</Keeping>", "<Viewer>0</Viewer>", "<MailerPath>/usr/bin/true</MailerPath>",
+                                        "<Filter>2;0;0;0;0</Filter>", "<FilterHalfSizeFont>True;False;False;False;False</FilterHalfSizeFont>", "<FilterSpoofing>False;True;True;True;True</FilterSpoofing>"}
+            Assert.Contains(element, xml)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AnIpRangeIsAddedListedAndDeletedAndABadAddressRefused()
         Dim ranges = Function() Programs.Query("SELECT N, B FROM T_IpListUser")
         Dim window As String = OpenSettings()
