@@ -33,30 +33,30 @@ Public Class Desktop
     End Sub
 
     ''' <summary>
-    ''' The shown window with the title, or Nothing. Titles are compared here: xdotool's own
-    ''' search does not match the Japanese ones that Mono sets.
+    ''' The shown window with the title (a top-level one when asked), or Nothing. Titles are
+    ''' compared here: xdotool's own search does not match the Japanese ones that Mono sets.
     ''' </summary>
-    Public Shared Function ShownWindow(title As String) As String
-        Return XDoTool("search --onlyvisible --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).
+    Public Shared Function ShownWindow(title As String, Optional topLevel As Boolean = False) As String
+        Return XDoTool("search --onlyvisible " & If(topLevel, "--maxdepth 1 ", "") & "--name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).
             FirstOrDefault(Function(window) XDoTool("getwindowname " & window) = title)
     End Function
 
     ''' <summary>Waits for a shown window with the title; Nothing when none came.</summary>
-    Public Shared Function WaitForWindow(title As String) As String
+    Public Shared Function WaitForWindow(title As String, Optional topLevel As Boolean = False) As String
         Dim window As String = Nothing
         Programs.WaitFor(Function()
-                             window = ShownWindow(title)
+                             window = ShownWindow(title, topLevel)
                              Return window IsNot Nothing
                          End Function)
         Return window
     End Function
 
     ''' <summary>
-    ''' Waits for a shown window with the title, types the keys to it and waits for that window to
-    ''' go (a button of the same text may stay).
+    ''' Waits for a shown top-level window with the title (a button or label may bear it too), types
+    ''' the keys to it and waits for that window to go.
     ''' </summary>
     Public Shared Function KeysTo(title As String, keys As String) As Boolean
-        Dim window As String = WaitForWindow(title)
+        Dim window As String = WaitForWindow(title, topLevel:=True)
         If window Is Nothing Then Return False
         XDoTool("windowfocus " & window)
         XDoTool("key --window " & window & " " & keys)
