@@ -47,10 +47,14 @@ Public Class SettingsProgramTests
         Fill(window, 338, 132, "test")
         Fill(window, 338, 162, "secret")
         Fill(window, 308, 240, CStr(MailServer.Pop3Port))
+        ' The second account's tab takes its own server, and the first keeps its edits.
+        Click(window, 285, 30)
+        Fill(window, 393, 102, "localhost")
+        Click(window, 205, 30)
         Click(window, 463, 340)
         Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
         Dim saved As String = File.ReadAllText(Settings)
-        Assert.Contains("<Server>127.0.0.1;;;;</Server>", saved)
+        Assert.Contains("<Server>127.0.0.1;localhost;;;</Server>", saved)
         Assert.Contains("<Port>11110;110;110;110;110</Port>", saved)
         Assert.DoesNotContain("secret", saved)
 
