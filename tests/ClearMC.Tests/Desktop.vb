@@ -37,8 +37,12 @@ Public Class Desktop
     ''' compared here: xdotool's own search does not match the Japanese ones that Mono sets.
     ''' </summary>
     Public Shared Function ShownWindow(title As String, Optional topLevel As Boolean = False) As String
-        Return XDoTool("search --onlyvisible " & If(topLevel, "--maxdepth 1 ", "") & "--name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).
-            FirstOrDefault(Function(window) XDoTool("getwindowname " & window) = title)
+        Return ShownWindows(topLevel).FirstOrDefault(Function(window) XDoTool("getwindowname " & window) = title)
+    End Function
+
+    ''' <summary>The shown windows (only the top-level ones when asked).</summary>
+    Private Shared Function ShownWindows(Optional topLevel As Boolean = False) As String()
+        Return XDoTool("search --onlyvisible " & If(topLevel, "--maxdepth 1 ", "") & "--name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     ''' <summary>Waits for a shown window with the title; Nothing when none came.</summary>
@@ -60,7 +64,7 @@ Public Class Desktop
         If window Is Nothing Then Return False
         XDoTool("windowfocus " & window)
         XDoTool("key --window " & window & " " & keys)
-        Return Programs.WaitFor(Function() Not XDoTool("search --onlyvisible --name .").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Contains(window))
+        Return Programs.WaitFor(Function() Not ShownWindows().Contains(window))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
