@@ -329,6 +329,66 @@ Public Class SettingsProgramTests
         Next
     End Sub
 
+    ''' <summary>Picks the colour box's red and presses its OK.</summary>
+    Private Shared Sub PickRed()
+        Dim colours As String = Desktop.WaitForWindow("Color", topLevel:=True)
+        Assert.NotNull(colours)
+        Click(colours, 17, 54)
+        Click(colours, 38, 282)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("Color", True) Is Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub ThePopupTakesAColourOrAnImageFromItsDialogsAndTheFontsColourAndSize()
+        Dim image As String = Path.Combine(Programs.Home, "popup.png")
+        Using bitmap As New Drawing.Bitmap(200, 120)
+            bitmap.Save(image)
+        End Using
+        Dim window As String = OpenSettings()
+        Click(window, 60, 58)
+        Click(window, 193, 163)
+
+        ' The second account's popup in a colour of the colour box.
+        Click(window, 60, 42)
+        Click(window, 285, 30)
+        Click(window, 465, 189)
+        PickRed()
+
+        ' The first's: a font, the sender's line one size up and red, and an image.
+        Click(window, 205, 30)
+        Click(window, 301, 152)
+        Click(window, 300, 182)
+        Desktop.XDoTool("key --window " & window & " Down Return")
+        Click(window, 440, 218)
+        Desktop.XDoTool("key --window " & window & " Down Return")
+        Click(window, 346, 218)
+        PickRed()
+        Click(window, 200, 152)
+        Click(window, 190, 222)
+        Click(window, 535, 220)
+        Assert.True(Answer("Open", image))
+
+        ' The test popup takes the image's size and the line's.
+        Click(window, 553, 121)
+        Dim sender As String = Desktop.WaitForWindow("テストからメールが届きました。")
+        Assert.NotNull(sender)
+        Assert.Contains("Geometry: 185x22", Desktop.XDoTool("getwindowgeometry " & sender))
+        Assert.Contains("Geometry: 206x126", Desktop.XDoTool("search --onlyvisible --maxdepth 1 --name ^ getwindowgeometry %@"))
+        Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerPopup", "ClearMPopupClose"))
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("件名:テストデータ") Is Nothing))
+
+        Click(window, 463, 340)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
+        Dim xml As String = File.ReadAllText(Settings)
+        Dim values = Function(name As String) xml.Split({"<" & name & ">"}, StringSplitOptions.None)(1).Split("<"c)(0).Split(";"c)
+        Assert.Equal({"99", "50"}, values("Color").Take(2))
+        Assert.Equal("-65536", values("PopupColor")(1))
+        Assert.Equal(image, values("PopupFile")(0))
+        Assert.Contains(values("Font")(0), Drawing.FontFamily.Families.Select(Function(family) family.Name))
+        Assert.Equal("10", values("SubjectFontSize")(0))
+        Assert.Equal("-65536", values("SubjectColor")(0))
+    End Sub
+
     <Fact>
     Public Sub AnIpRangeIsAddedListedAndDeletedAndABadAddressRefused()
         Dim ranges = Function() Programs.Query("SELECT N, B FROM T_IpListUser")
