@@ -16,7 +16,7 @@ Partial Public Class Form2
     Dim MemoryServer(4) As String
     Dim MemoryUser(4) As String
     Dim MemoryPassword(4) As String
-    Dim MemoryPort(4) As Integer
+    Dim MemoryPort(4) As String
     Dim MemoryProtocol(4) As Integer
     Dim MemorySSL(4) As Integer
     Dim MemoryColor(4) As Integer

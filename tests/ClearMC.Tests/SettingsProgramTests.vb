@@ -47,15 +47,23 @@ Public Class SettingsProgramTests
         Fill(window, 338, 132, "test")
         Fill(window, 338, 162, "secret")
         Fill(window, 308, 240, CStr(MailServer.Pop3Port))
-        ' The second account's tab takes its own server, and the first keeps its edits.
+        ' The second account's tab takes its own fields (a bad port becomes 110), and the first keeps its edits.
         Click(window, 285, 30)
+        Fill(window, 333, 72, "work")
         Fill(window, 393, 102, "localhost")
+        Click(window, 548, 72)
+        Click(window, 208, 197)
+        Click(window, 522, 243)
+        Fill(window, 308, 240, "abc")
+        Fill(window, 298, 287, "15")
         Click(window, 205, 30)
         Click(window, 463, 340)
         Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
         Dim saved As String = File.ReadAllText(Settings)
-        Assert.Contains("<Server>127.0.0.1;localhost;;;</Server>", saved)
-        Assert.Contains("<Port>11110;110;110;110;110</Port>", saved)
+        For Each element As String In {"<AccountName>アカウント1;work;", "<Server>127.0.0.1;localhost;;;</Server>", "<Port>11110;110;110;110;110</Port>",
+                                        "<Protocol>0;2;0;0;0</Protocol>", "<SSL>0;-1;0;0;0</SSL>", "<CheckStop>False;True;False;False;False</CheckStop>", "<Interval>900</Interval>"}
+            Assert.Contains(element, saved)
+        Next
         Assert.DoesNotContain("secret", saved)
 
         MailServer.DeliverMail("sender@example.com", "設定から")
@@ -64,7 +72,7 @@ Public Class SettingsProgramTests
     End Sub
 
     <Fact>
-    Public Sub CancelDiscardsTheEditsAndABadPortBecomes110()
+    Public Sub CancelDiscardsTheEdits()
         Dim window As String = OpenSettings()
         Dim before As String = File.ReadAllText(Settings)
         Fill(window, 393, 102, "mail.example.com")
