@@ -49,6 +49,11 @@ Public Class MailServer
         Return "=?ISO-2022-JP?B?" & Convert.ToBase64String(Global.System.Text.Encoding.GetEncoding("iso-2022-jp").GetBytes(phrase)) & "?=" & rest
     End Function
 
+    ''' <summary>What dovecot has logged: each session's logout line counts what it fetched.</summary>
+    Public Shared Function Log() As String
+        Return File.ReadAllText("/tmp/clearmc-dovecot/dovecot.log")
+    End Function
+
     ''' <summary>How many messages the mailbox holds.</summary>
     Public Shared Function Count() As Integer
         Return Directory.GetFiles(Path.Combine(Maildir, "new")).Length + Directory.GetFiles(Path.Combine(Maildir, "cur")).Length
