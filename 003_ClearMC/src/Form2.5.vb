@@ -189,6 +189,7 @@ Partial Public Class Form2
         If TreeView1.SelectedNode.Tag = "pnlKankyo" Or TreeView1.SelectedNode.Tag = "pnllanguage" Then
             myPanel.Top = rdoAccount1.Top
             myPanel.Left = rdoAccount1.Left
+            myPanel.BringToFront()
         Else
             If TreeView1.SelectedNode.Tag = "pnlCheck" Then
                 myPanel.Top = pnlAccount.Top

@@ -305,9 +305,11 @@ Public Class SettingsProgramTests
         Click(window, 200, 152)
         Click(window, 190, 286)
 
-        ' Environment: the whole mail kept; the mailer on a double click; the list kept 10 days, not
-        ' deleted; the saved mail deleted.
+        ' Environment: the first check 30 seconds late; the whole mail kept; the mailer on a double
+        ' click; the list kept 10 days, not deleted; the saved mail deleted.
         Click(window, 60, 74)
+        Click(window, 190, 36)
+        Fill(window, 410, 36, "30")
         Click(window, 190, 87)
         Click(window, 258, 199)
         Fill(window, 390, 226, "/usr/bin/true")
@@ -331,7 +333,7 @@ Public Class SettingsProgramTests
         For Each element As String In {"<Color>1;1;2;3;4</Color>", "<Opacity>true</Opacity>", "<PopupAct>1</PopupAct>", "<PopupPosition>1</PopupPosition>",
                                         "<IconBlink>false</IconBlink>", "<Title>true</Title>", "<PopupLoop>false</PopupLoop>", "<PopupWait>20</PopupWait>", "<PopupList>1</PopupList>",
                                         "<SoundFile>" & sound & ";;;;</SoundFile>", "<SoundStartPos>1000;;;;</SoundStartPos>", "<SoundEndPos>3000;;;;</SoundEndPos>", "<NoSound>true</NoSound>",
-                                        "<AllReceive>true</AllReceive>", "<AutoDelete>false</AutoDelete>", "<Keeping>10</Keeping>", "<Viewer>0</Viewer>", "<MailerPath>/usr/bin/true</MailerPath>",
+                                        "<CheckDelay>30</CheckDelay>", "<AllReceive>true</AllReceive>", "<AutoDelete>false</AutoDelete>", "<Keeping>10</Keeping>", "<Viewer>0</Viewer>", "<MailerPath>/usr/bin/true</MailerPath>",
                                         "<Filter>2;0;0;0;0</Filter>", "<FilterHalfSizeFont>True;False;False;False;False</FilterHalfSizeFont>", "<FilterSpoofing>False;True;True;True;True</FilterSpoofing>"}
             Assert.Contains(element, xml)
         Next
