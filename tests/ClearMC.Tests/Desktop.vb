@@ -67,6 +67,16 @@ Public Class Desktop
         Return Programs.WaitFor(Function() Not ShownWindows().Contains(window))
     End Function
 
+    ''' <summary>The desktop's clipboard text, read as a program reads it.</summary>
+    Public Shared Function ClipboardText() As String
+        Dim text As String = ""
+        Dim reader As New Threading.Thread(Sub() text = Global.System.Windows.Forms.Clipboard.GetText())
+        reader.SetApartmentState(Threading.ApartmentState.STA)
+        reader.Start()
+        reader.Join()
+        Return text
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Tray.HasExited Then Tray.Kill()
         Tray.WaitForExit(10000)
