@@ -283,6 +283,11 @@ Public Class SettingsProgramTests
         Assert.True(Answer("Open", sound))
         Fill(window, 280, 115, "1000")
         Fill(window, 413, 115, "3000")
+        ' It plays between them and stops, with no box telling of a failure.
+        Click(window, 491, 87)
+        Threading.Thread.Sleep(1500)
+        Assert.Null(Desktop.ShownWindow("Clear MailChecker", True))
+        Click(window, 461, 87)
         Click(window, 193, 163)
 
         ' Popup: red, translucent; fade in, centre; no blinking, a title after the sender, closing after 20 seconds.
