@@ -67,6 +67,11 @@ Public Class Desktop
         Return Programs.WaitFor(Function() Not ShownWindows().Contains(window))
     End Function
 
+    ''' <summary>Where xdotool places the window on the screen, as x and y.</summary>
+    Public Shared Function Position(window As String) As Integer()
+        Return XDoTool("getwindowgeometry " & window).Split({"Position: "}, StringSplitOptions.None)(1).Split(" "c)(0).Split(","c).Select(Function(value) CInt(value)).ToArray()
+    End Function
+
     ''' <summary>The desktop's clipboard text, read as a program reads it.</summary>
     Public Shared Function ClipboardText() As String
         Dim text As String = ""

@@ -29,6 +29,13 @@ Public Class SettingsProgramTests
         Return window
     End Function
 
+    ''' <summary>Presses OK, waits for the window to close and returns the settings.config it saved.</summary>
+    Private Function SaveAndClose(window As String) As String
+        Click(window, 463, 340)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
+        Return File.ReadAllText(Settings)
+    End Function
+
     ''' <summary>Clicks a point of the window and types the text in place of the field's.</summary>
     Private Shared Sub Fill(window As String, x As Integer, y As Integer, text As String)
         Desktop.XDoTool("mousemove --window " & window & " " & x & " " & y & " click --repeat 3 1")
@@ -57,9 +64,7 @@ Public Class SettingsProgramTests
         Fill(window, 308, 240, "abc")
         Fill(window, 298, 287, "15")
         Click(window, 205, 30)
-        Click(window, 463, 340)
-        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
-        Dim saved As String = File.ReadAllText(Settings)
+        Dim saved As String = SaveAndClose(window)
         For Each element As String In {"<AccountName>アカウント1;work;", "<Server>127.0.0.1;localhost;;;</Server>", "<Port>11110;110;110;110;110</Port>",
                                         "<Protocol>0;2;0;0;0</Protocol>", "<SSL>0;-1;0;0;0</SSL>", "<CheckStop>False;True;False;False;False</CheckStop>", "<Interval>900</Interval>"}
             Assert.Contains(element, saved)
@@ -115,9 +120,7 @@ Public Class SettingsProgramTests
         Click(window, 76, 90)
         Click(window, 491, 280)
         Assert.True(Desktop.KeysTo("確認", "Return"))
-        Click(window, 463, 340)
-        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
-        Dim saved As String = File.ReadAllText(Settings)
+        Dim saved As String = SaveAndClose(window)
         Assert.Contains("<FilterWord>True;False;False;False;False</FilterWord>", saved)
         Assert.Contains("<AllReceive>true</AllReceive>", saved)
     End Sub
@@ -332,9 +335,7 @@ Public Class SettingsProgramTests
         Click(window, 333, 288)
         Click(window, 491, 230)
 
-        Click(window, 463, 340)
-        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
-        Dim xml As String = File.ReadAllText(Settings)
+        Dim xml As String = SaveAndClose(window)
         For Each element As String In {"<Color>1;1;2;3;4</Color>", "<Opacity>true</Opacity>", "<PopupAct>1</PopupAct>", "<PopupPosition>1</PopupPosition>",
                                         "<IconBlink>false</IconBlink>", "<Title>true</Title>", "<PopupLoop>false</PopupLoop>", "<PopupWait>20</PopupWait>", "<PopupList>1</PopupList>",
                                         "<SoundFile>" & sound & ";;;;</SoundFile>", "<SoundStartPos>1000;;;;</SoundStartPos>", "<SoundEndPos>3000;;;;</SoundEndPos>", "<NoSound>true</NoSound>",
@@ -392,9 +393,7 @@ Public Class SettingsProgramTests
         Assert.True(RemotingPeer.SendWhenServed("ClearMailCheckerPopup", "ClearMPopupClose"))
         Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("件名:テストデータ") Is Nothing))
 
-        Click(window, 463, 340)
-        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("設定") Is Nothing))
-        Dim xml As String = File.ReadAllText(Settings)
+        Dim xml As String = SaveAndClose(window)
         Dim values = Function(name As String) xml.Split({"<" & name & ">"}, StringSplitOptions.None)(1).Split("<"c)(0).Split(";"c)
         Assert.Equal({"99", "50"}, values("Color").Take(2))
         Assert.Equal("-65536", values("PopupColor")(1))
