@@ -85,6 +85,9 @@ Partial Public Class Form3
         wkTST = tstAccount5
         Call AccoutButtonSet(wkAC, wkTST)
 
+        ' Mono gives a TextBox a menu of its own until ContextMenu is set; set to Nothing (as it
+        ' already is on Windows), the preview shows its ContextMenuStrip2.
+        txtPreView.ContextMenu = Nothing
         If PubPreView = True Then
             PubPreView = True
             txtPreView.Visible = True
