@@ -74,10 +74,12 @@ Public Class Programs
 
     ''' <summary>
     ''' Lays Debian's libmecab where the programs look for MeCab, as the README's start commands
-    ''' do: a file named C:\Program Files\MeCab\bin\libmecab.dll in the working folder.
+    ''' do: a file named C:\Program Files\MeCab\bin\libmecab.dll in the working folder. Debian's
+    ''' libmecab2 puts the library in the machine's own folder under /usr/lib.
     ''' </summary>
     Public Sub LayMeCab()
-        File.Copy("/usr/lib/x86_64-linux-gnu/libmecab.so.2", Path.Combine(Home, "C:\Program Files\MeCab\bin\libmecab.dll"))
+        Dim library As String = Directory.GetDirectories("/usr/lib").Select(Function(folder) Path.Combine(folder, "libmecab.so.2")).Single(AddressOf File.Exists)
+        File.Copy(library, Path.Combine(Home, "C:\Program Files\MeCab\bin\libmecab.dll"))
     End Sub
 
     ''' <summary>
