@@ -4,9 +4,8 @@ Partial Public Class Form2
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles btnSoundSelect.Click
         OpenFileDialog1.InitialDirectory = txtSoundFile.Text
         OpenFileDialog1.FileName = System.IO.Path.GetFileName(txtSoundFile.Text)
-        ' The dialog result is not checked, so on Cancel FileName keeps the name preset above;
-        ' only an empty name falls back to the default sound.
-        OpenFileDialog1.ShowDialog()
+        ' Cancel keeps the sound file as it was; only an empty name falls back to the default sound.
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim n As String
         n = OpenFileDialog1.FileName
         If n = "" Then
@@ -364,9 +363,9 @@ Partial Public Class Form2
         tmpStr = ListBox1.Text
         orgTxt = tmpStr
 
-        ' Tag 0 asks for a word; every other Tag, including the refused-word list, uses the
+        ' Tags 0 and 3 (white and refused words) ask for a word; the address lists use the
         ' address prompt.
-        If GroupBox3.Tag = 0 Then
+        If GroupBox3.Tag = 0 Or GroupBox3.Tag = 3 Then
             tmpStr = InputBox("変更するワード名を入力してください。", "ワード名称変更", tmpStr)
         Else
             tmpStr = InputBox("変更するアドレス名を入力してください。", "アドレス名称変更", tmpStr)

@@ -175,9 +175,7 @@ Partial Public Class Form2
     End Sub
 
     Private Sub pop_CertificateValidation(ByVal sender As Object, ByVal e As CertificateValidationArgs)
-        ' サーバーに自己署名証明書を使用する場合には、
-        ' 証明書を受け入れる必要があります。
-        e.Cancel = False
+        ' 証明書の検証で誤りがあれば (e.Cancel = True) 接続を拒否します。
     End Sub
 
 #End Region
@@ -274,6 +272,8 @@ Partial Public Class Form2
                 Try
                     Kill(strFileName)
                 Catch exx As Exception
+                    MsgBox(exx.Message, MsgBoxStyle.Exclamation, "保存メール削除")
+                    Exit Sub
                 End Try
             Next
             MsgBox("保存しているメールを削除しました。", MsgBoxStyle.OkOnly, "保存メール削除")
@@ -392,7 +392,7 @@ Partial Public Class Form2
                 trvEncode.Nodes.Add(StrZennou)
                 strZennou2 = TEncodeBindingSource.Item(lngCount).Item(3) & " / " & TEncodeBindingSource.Item(lngCount).Item(1)
                 trvEncode.Nodes(NeedCheck).Nodes.Add(strZennou2)
-                ChkSet = TEncodeBindingSource.Item(lngCount).Item(4)
+                ChkSet = Not IsDBNull(TEncodeBindingSource.Item(lngCount).Item(4)) AndAlso TEncodeBindingSource.Item(lngCount).Item(4)
                 trvEncode.Nodes(NeedCheck).Nodes(trvEncode.Nodes(NeedCheck).Nodes.Count - 1).Checked = ChkSet
                 trvEncode.Nodes(NeedCheck).Nodes(trvEncode.Nodes(NeedCheck).Nodes.Count - 1).Tag = lngCount
                 If ChkSet = False Then
@@ -406,7 +406,7 @@ Partial Public Class Form2
             Else
                 strZennou2 = TEncodeBindingSource.Item(lngCount).Item(3) & " / " & TEncodeBindingSource.Item(lngCount).Item(1)
                 trvEncode.Nodes(NeedCheck).Nodes.Add(strZennou2)
-                ChkSet = TEncodeBindingSource.Item(lngCount).Item(4)
+                ChkSet = Not IsDBNull(TEncodeBindingSource.Item(lngCount).Item(4)) AndAlso TEncodeBindingSource.Item(lngCount).Item(4)
                 trvEncode.Nodes(NeedCheck).Nodes(trvEncode.Nodes(NeedCheck).Nodes.Count - 1).Checked = ChkSet
                 trvEncode.Nodes(NeedCheck).Nodes(trvEncode.Nodes(NeedCheck).Nodes.Count - 1).Tag = lngCount
                 If ChkSet = False Then

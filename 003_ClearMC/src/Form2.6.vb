@@ -23,10 +23,8 @@ Partial Public Class Form2
                         Dim RefusalRow As DataRow
                         Do While sr.Peek() > -1
                             stextline = sr.ReadLine
-                            ' A blank line ends the whole import here. Rows already added stay in
-                            ' the DataTable, but the list refresh and the Update below are
-                            ' skipped, so they are not saved by this call.
-                            If stextline = "" Then Exit Sub
+                            ' A blank line is skipped.
+                            If stextline = "" Then Continue Do
 
                             drw = Me.ClearMCDataSet.Tables("T_WhiteWord")
                             ' Single quotes are doubled so that the line can sit inside the quoted
@@ -34,12 +32,12 @@ Partial Public Class Form2
                             ' '単語='O''Neil''.
                             Dim fdrws As DataRow() = drw.Select("単語='" & stextline.Replace("'", "''") & "'")
                             ' The loop body runs only when a duplicate exists. OK skips this line
-                            ' and reads the next one. Cancel leaves the import the same way a
-                            ' blank line does.
+                            ' and reads the next one. Cancel ends the reading; the lines added so
+                            ' far are listed and saved.
                             For Each row As DataRow In fdrws
                                 Dim r = MsgBox(stextline & ":すでにワードが存在します。", MsgBoxStyle.Information + MsgBoxStyle.OkCancel, "ワード追加")
                                 If r = MsgBoxResult.Cancel Then
-                                    Exit Sub
+                                    Exit Do
                                 Else
                                     Continue Do
                                 End If
@@ -82,7 +80,7 @@ Partial Public Class Form2
 
                         Do While sr.Peek() > -1
                             stextline = sr.ReadLine
-                            If stextline = "" Then Exit Sub
+                            If stextline = "" Then Continue Do
 
                             drw = Me.ClearMCDataSet.Tables("T_SafeMailAddress")
                             Dim fdrws As DataRow() = drw.Select("MailAddress='" & stextline.Replace("'", "''") & "'")
@@ -90,7 +88,7 @@ Partial Public Class Form2
                             For Each row As DataRow In fdrws
                                 Dim r = MsgBox(stextline & ":すでにアドレスが存在します。", MsgBoxStyle.Information + MsgBoxStyle.OkCancel, "アドレス追加")
                                 If r = MsgBoxResult.Cancel Then
-                                    Exit Sub
+                                    Exit Do
                                 Else
                                     Continue Do
                                 End If
@@ -129,7 +127,7 @@ Partial Public Class Form2
 
                         Do While sr.Peek() > -1
                             stextline = sr.ReadLine
-                            If stextline = "" Then Exit Sub
+                            If stextline = "" Then Continue Do
 
                             drw = Me.ClearMCDataSet.Tables("T_RefusalMailAddress")
                             Dim fdrws As DataRow() = drw.Select("MailAddress='" & stextline.Replace("'", "''") & "'")
@@ -137,7 +135,7 @@ Partial Public Class Form2
                             For Each row As DataRow In fdrws
                                 Dim r = MsgBox(stextline & ":すでにアドレスが存在します。", MsgBoxStyle.Information + MsgBoxStyle.OkCancel, "アドレス追加")
                                 If r = MsgBoxResult.Cancel Then
-                                    Exit Sub
+                                    Exit Do
                                 Else
                                     Continue Do
                                 End If
@@ -178,14 +176,14 @@ Partial Public Class Form2
 
                         Do While sr.Peek() > -1
                             stextline = sr.ReadLine
-                            If stextline = "" Then Exit Sub
+                            If stextline = "" Then Continue Do
 
                             drw = Me.ClearMCDataSet.Tables("T_RefusalWord")
                             Dim fdrws As DataRow() = drw.Select("単語='" & stextline.Replace("'", "''") & "'")
                             For Each row As DataRow In fdrws
                                 Dim r = MsgBox(stextline & ":すでにワードが存在します。", MsgBoxStyle.Information + MsgBoxStyle.OkCancel, "ワード追加")
                                 If r = MsgBoxResult.Cancel Then
-                                    Exit Sub
+                                    Exit Do
                                 Else
                                     Continue Do
                                 End If
@@ -296,7 +294,7 @@ Partial Public Class Form2
     ''' </summary>
     Public Function IPdecode(ByVal wkIP As String) As String
         Dim wk, mywork As String
-        wk = Strings.Right("00000000" & Convert.ToString(CLng(wkIP), 2), 32)
+        wk = Strings.Right(New String("0"c, 32) & Convert.ToString(CLng(wkIP), 2), 32)
         mywork = Convert.ToInt32(wk.Substring(0, 8), 2) & "." & Convert.ToInt32(wk.Substring(8, 8), 2) & "." & Convert.ToInt32(wk.Substring(16, 8), 2) & "." & Convert.ToInt32(wk.Substring(24, 8), 2)
         Return mywork
     End Function
@@ -370,13 +368,12 @@ Partial Public Class Form2
 
 
     ''' <summary>
-    ''' Accepts anything IsNumeric accepts that lies from 0 up to 255, and rejects empty or
-    ''' non-numeric text.
+    ''' Accepts whole numbers from 0 up to 255, and rejects empty, fractional or non-numeric text.
     ''' </summary>
     Private Function ipNumCheck(ByVal wkNum As Object) As Boolean
         If IsNumeric(wkNum) = False Then
             ipNumCheck = False
-        ElseIf wkNum < 256 And wkNum >= 0 Then
+        ElseIf wkNum < 256 And wkNum >= 0 And wkNum = Int(CDbl(wkNum)) Then
             ipNumCheck = True
         Else
             ipNumCheck = False
@@ -581,6 +578,7 @@ Partial Public Class Form2
     Private Sub rdbSelectBMP_Click(sender As Object, e As EventArgs) Handles rdbSelectBMP.Click
         If System.IO.File.Exists(txtPopupFile.Text) Then
             ' Image.FromFile keeps the file open until the image is disposed.
+            If pcbPopup.Image IsNot Nothing Then pcbPopup.Image.Dispose()
             pcbPopup.Image = Image.FromFile(txtPopupFile.Text)
         End If
         pcbPopup.SizeMode = PictureBoxSizeMode.Zoom

@@ -59,7 +59,7 @@ Partial Public Class Form2
         'ファイル選択// 22/12/20
         OpenFileDialog4.InitialDirectory = txtPopupFile.Text
         OpenFileDialog4.FileName = System.IO.Path.GetFileName(txtPopupFile.Text)
-        OpenFileDialog4.ShowDialog()
+        If OpenFileDialog4.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim wkFilePath As String = OpenFileDialog4.FileName
         txtPopupFile.Text = wkFilePath
 
@@ -68,6 +68,7 @@ Partial Public Class Form2
             rdbBlue.Checked = True
             Exit Sub
         End If
+        If pcbPopup.Image IsNot Nothing Then pcbPopup.Image.Dispose()
         pcbPopup.Image = Bitmap.FromFile(wkFilePath)
     End Sub
 
@@ -103,6 +104,7 @@ Partial Public Class Form2
         g2.DrawLine(pn, wkCenterX, 0, wkCenterX, wkHeigth)
 
         pn.Dispose()
+        lgb.Dispose()
         g2.Dispose()
     End Sub
 
@@ -270,8 +272,8 @@ Partial Public Class Form2
 
         Try
             Shell(GetAppPath() + "\CLMpopup.exe", AppWinStyle.NormalNoFocus)
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub

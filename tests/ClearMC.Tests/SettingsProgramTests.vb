@@ -168,6 +168,8 @@ Public Class SettingsProgramTests
     <Fact>
     Public Sub TheEncodingTreeChecksAGroupOrAllButJapaneseAndUnicodeAndSavesIt()
         Dim refused = Function(group As String) CLng(Programs.Query("SELECT count(*) FROM T_Encode WHERE フィルタ <> 0 AND 言語 " & group).Single()(0))
+        ' An encoding with no check stored, first of its group or after the first, is unchecked.
+        Programs.Query("UPDATE T_Encode SET フィルタ = NULL WHERE エンコード IN ('euc-jp', 'utf-8')")
         Dim window As String = OpenSettings()
         Click(window, 76, 90)
         Click(window, 203, 285)
@@ -203,12 +205,12 @@ Public Class SettingsProgramTests
     <InlineData(240, 230, "T_WhiteWord", "ホワイトワード", "ワード", "ワード")>
     <InlineData(237, 180, "T_SafeMailAddress", "差出人セーフリスト", "アドレス", "アドレス")>
     <InlineData(397, 180, "T_RefusalMailAddress", "拒否リスト", "アドレス", "アドレス")>
-    <InlineData(383, 230, "T_RefusalWord", "拒否ワード", "ワード", "アドレス")>
+    <InlineData(383, 230, "T_RefusalWord", "拒否ワード", "ワード", "ワード")>
     Public Sub EachListImportsAddsRenamesDeletesAndExportsItsEntriesAndIgnoresAnEmptyOne(x As Integer, y As Integer, table As String, list As String, kind As String, renaming As String)
         Dim entries = Function() String.Join(" ", Programs.Query("SELECT * FROM " & table).Select(Function(row) CStr(row(0))).OrderBy(Function(entry) entry))
         Dim imported As String = Path.Combine(Programs.Home, "imported.txt")
         Dim exported As String = Path.Combine(Programs.Home, "exported.txt")
-        File.WriteAllLines(imported, {"alpha", "beta"})
+        File.WriteAllLines(imported, {"alpha", "", "beta"})
         Dim window As String = OpenSettings()
         Click(window, 76, 90)
         Click(window, x, y)
@@ -273,7 +275,8 @@ Public Class SettingsProgramTests
 
     <Fact>
     Public Sub ThePopupSoundEnvironmentAndFilterFieldsAreSavedAndThePopupTestShowsATestMail()
-        Dim sound As String = Path.Combine(Programs.Home, "sound.wav")
+        Dim sound As String = Path.Combine(Programs.Home, "sounds", "sound.wav")
+        Directory.CreateDirectory(Path.GetDirectoryName(sound))
         File.WriteAllBytes(sound, New Byte(99) {})
         Dim saved As String = Path.Combine(Programs.DataFolder, "ReceivedMailData", "1.txt")
         Directory.CreateDirectory(Path.GetDirectoryName(saved))
@@ -284,6 +287,11 @@ Public Class SettingsProgramTests
         Click(window, 60, 58)
         Click(window, 550, 87)
         Assert.True(Answer("Open", sound))
+        ' Cancel keeps it.
+        Click(window, 550, 87)
+        Click(Desktop.WaitForWindow("Cancel"), 5, 5)
+        Assert.True(Programs.WaitFor(Function() Desktop.ShownWindow("Open") Is Nothing))
+
         Fill(window, 280, 115, "1000")
         Fill(window, 413, 115, "3000")
         ' It plays between them and stops, with no box telling of a failure.
@@ -406,6 +414,7 @@ Public Class SettingsProgramTests
     <Fact>
     Public Sub AnIpRangeIsAddedListedAndDeletedAndABadAddressRefused()
         Dim ranges = Function() Programs.Query("SELECT N, B FROM T_IpListUser")
+        Programs.Query("INSERT INTO T_IpListUser VALUES (1, 255)")
         Dim window As String = OpenSettings()
         Click(window, 76, 90)
         Click(window, 489, 173)
@@ -418,15 +427,18 @@ Public Class SettingsProgramTests
                         Click(window, 572, 86)
                     End Sub
         range({"192", "168", "10", "0", "192", "168", "10", "255"})
-        Assert.True(Programs.WaitFor(Function() ranges().Count = 1))
-        Assert.Equal({3232238080.0, 3232238335.0}, ranges().Single().Select(Function(value) CDbl(value)))
+        Assert.True(Programs.WaitFor(Function() ranges().Count = 2))
 
-        range({"192", "168", "10", "0", "192", "168", "10", "999"})
-        Assert.True(Desktop.KeysTo("IPアドレス", "Return"))
-        Assert.Single(ranges())
+        For Each part As String In {"999", "25.5"}
+            range({"192", "168", "10", "0", "192", "168", "10", part})
+            Assert.True(Desktop.KeysTo("IPアドレス", "Return"))
+        Next
+        Assert.Equal(2, ranges().Count)
 
+        ' The stored 0.0.0.1～0.0.0.255 is listed first.
         Click(window, 220, 145)
         Click(window, 497, 149)
-        Assert.True(Programs.WaitFor(Function() ranges().Count = 0))
+        Assert.True(Programs.WaitFor(Function() ranges().Count = 1))
+        Assert.Equal({3232238080.0, 3232238335.0}, ranges().Single().Select(Function(value) CDbl(value)))
     End Sub
 End Class
