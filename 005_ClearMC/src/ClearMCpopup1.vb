@@ -240,7 +240,7 @@ Public Class ClearMCpopup1
                         If ((e.Button And MouseButtons.Left) = MouseButtons.Left) And (dragging = True) And (MouseDownSw = 0) Then
                             MouseDownSw = 5
                         End If
-                    ElseIf (EY >= (DY - 10)) And (EY <= DX) Then
+                    ElseIf (EY >= (DY - 10)) And (EY <= DY) Then
                         Me.Cursor = Cursors.SizeNS
                         If ((e.Button And MouseButtons.Left) = MouseButtons.Left) And (dragging = True) And (MouseDownSw = 0) Then
                             MouseDownSw = 2
@@ -415,6 +415,7 @@ Public Class ClearMCpopup1
                 Try
                     PrvGrad = False
                     ' Image.FromFile keeps the file open while the image is in use.
+                    If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
                     Me.BackgroundImage = System.Drawing.Image.FromFile(pubPopupFile(Form6.pubAccountIndex))
                     Me.BackgroundImageLayout = ImageLayout.Stretch
                 Catch

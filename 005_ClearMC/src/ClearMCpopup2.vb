@@ -607,7 +607,7 @@ Public Class ClearMCpopup2
     Private Sub ClearMCpopup_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            PopupMailView()
+            ' Form1_MouseDown has already shown or hidden the body for this right button.
         Else
 
             ' After a drag, the release is ignored. A left click while the body is hidden ends the
@@ -797,7 +797,6 @@ Public Class ClearMCpopup2
                     Else
                         Me.Top = wkNewTop
                     End If
-                    Me.Top = wkNewTop
                     Me.Height = wkNewHeight
                 Else
                     Me.Top += Me.Height - FormHeight

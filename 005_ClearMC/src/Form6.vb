@@ -384,8 +384,10 @@ Public Class Form6
 
             Case 99
                 Try
-                    pubFormHeight = Image.FromFile(pubPopupFile(pubUID)).Height
-                    pubFormWidth = Image.FromFile(pubPopupFile(pubUID)).Width
+                    Using popupImage As Image = Image.FromFile(pubPopupFile(pubUID))
+                        pubFormHeight = popupImage.Height
+                        pubFormWidth = popupImage.Width
+                    End Using
 
                 Catch
                     ' A missing or unreadable popup image ends the process after the message.
@@ -454,6 +456,8 @@ Public Class Form6
                         waveSw = True
                         nowAccount = pubUID
                         NextPopup()
+                        ' The call above opened the new window and started its worker.
+                        Exit Sub
                     End If
                 End If
 
@@ -512,6 +516,7 @@ Public Class Form6
                         waveSw = True
                         nowAccount = pubUID
                         NextPopup()
+                        Exit Sub
                     End If
                 End If
 
@@ -770,7 +775,7 @@ L_Error:
 
             Call TKMPinitialize(wkindex)  'TKMP初期化
             ' OLE DBに接続する
-            Dim con As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + MyApplication.UserAppDataPath + "\ClearMC.mdb")
+            Using con As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + MyApplication.UserAppDataPath + "\ClearMC.mdb")
 
             ' ＯｌｅＤｂコマンドの作成
             Dim cmd As OleDbCommand = con.CreateCommand
@@ -788,6 +793,7 @@ L_Error:
             wkEncode = cmd.ExecuteScalar()
 
             con.Close()
+            End Using
 
             'メール本体の取り出し
             If File.Exists(wkFile) = False Then
@@ -818,6 +824,8 @@ L_Error:
                             End If
                         Next
 
+                        ' 切断
+                        imap(wkindex).Close()   '切断
 
                     Catch ex As Exception
 
@@ -872,7 +880,8 @@ L_Error:
 
             End If
 
-            FindControl(taskbarNotifier2, "lblbody").Text = wkString
+            ' The box belongs to the popup's thread, so its text is set there.
+            taskbarNotifier2.Invoke(New Action(Sub() FindControl(taskbarNotifier2, "lblbody").Text = wkString))
 
         End If
 
@@ -916,7 +925,7 @@ L_Error:
 
             Call TKMPinitialize(wkindex)  'TKMP初期化
             ' OLE DBに接続する
-            Dim con As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + MyApplication.UserAppDataPath + "\ClearMC.mdb")
+            Using con As OleDbConnection = New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + MyApplication.UserAppDataPath + "\ClearMC.mdb")
 
             ' ＯｌｅＤｂコマンドの作成
             Dim cmd As OleDbCommand = con.CreateCommand
@@ -932,6 +941,7 @@ L_Error:
             wkEncode = cmd.ExecuteScalar()
 
             con.Close()
+            End Using
 
             'メール本体の取り出し
             If File.Exists(wkFile) = False Then
@@ -1013,7 +1023,7 @@ L_Error:
 
             End If
 
-            FindControl(taskbarNotifier3, "lblbody").Text = wkString
+            taskbarNotifier3.Invoke(New Action(Sub() FindControl(taskbarNotifier3, "lblbody").Text = wkString))
 
         End If
 
