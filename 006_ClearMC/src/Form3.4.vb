@@ -265,9 +265,11 @@ Partial Public Class Form3
     ''' </summary>
     Private Sub 正常メール処理(wkFileName As String, wkEncode As String)
         Dim MR As New TKMP.Reader.MailReader(wkFileName, False)
-        ' An empty charset column leaves EncodeCharset unset here.
+        ' An empty charset column falls back to iso-2022-jp, as when the mail was marked.
         If wkEncode <> "" Then
             MR.EncodeCharset = wkEncode
+        Else
+            MR.EncodeCharset = "iso-2022-jp"
         End If
         Dim msg As String = MR.MainText
         Dim parse As String = ""

@@ -367,7 +367,7 @@ Partial Public Class Form3
                     Try
                         System.Diagnostics.Process.Start(pubMailerPath)
                     Catch
-                        System.Diagnostics.Process.Start("C:\Windows\sysnative\cmd.exe /C" & pubMailerPath)
+                        System.Diagnostics.Process.Start("C:\Windows\sysnative\cmd.exe", "/C """ & pubMailerPath & """")
                     End Try
                 End If
             Else

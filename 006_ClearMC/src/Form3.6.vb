@@ -197,7 +197,7 @@ Partial Public Class Form3
                             ' value does not match that row. ExecuteScalar takes the first column
                             ' of the first matching row as the country code.
                             DB_Command1.CommandText = "SELECT * FROM T_IPlist WHERE [N]<" & wkIP2 & " AND [B] >" & wkIP2
-                            wkCountryCode = DB_Command1.ExecuteScalar
+                            wkCountryCode = DB_Command1.ExecuteScalar & ""
                             '================================
                             DB_Command1.CommandText = "SELECT 国コード,国名,フィルタ FROM(T_Country) " & _
                                                     " WHERE(国コード = ?);"
@@ -247,7 +247,7 @@ Partial Public Class Form3
         Try
             cnt = wkFrom.LastIndexOf("<")
             cnt2 = wkFrom.LastIndexOf(">")
-            If cnt > 0 And cnt2 > 0 Then
+            If cnt >= 0 And cnt2 > 0 Then
                 wkFrom = wkFrom.Substring(cnt + 1, cnt2 - cnt - 1)
             End If
 
@@ -320,6 +320,8 @@ Partial Public Class Form3
         Dim Preview As String = ""
         Dim wkMailReader As TKMP.Reader.MailReader
         wkMailReader = Nothing
+        ' The preview reads and fills the form's controls, so it runs on their thread.
+        If InvokeRequired Then Invoke(New Action(Sub() BackgroundWorker1_DoWork(sender, e))) : Exit Sub
 
         Try
             ' Nothing is previewed when PubPreView is off, and the box is cleared before each
@@ -478,7 +480,7 @@ end_p:
         '************************************
         'Fun:	クリップボードに文字列をコピーする
         '************************************
-        System.Windows.Forms.Clipboard.SetText(txtPreView.SelectedText)
+        If txtPreView.SelectedText <> "" Then System.Windows.Forms.Clipboard.SetText(txtPreView.SelectedText)
 
     End Sub
 

@@ -77,6 +77,7 @@ lblretry:
                 varKankyo = xs.Deserialize(f)
             Catch
                 Application.Exit()
+                Exit Sub
             Finally
                 f.Close()
             End Try
@@ -134,6 +135,7 @@ lblretry:
         pubPopupwait = varKankyo.PopupWait
         pubPopupAct = varKankyo.PopupAct
         pubPopupPosition = varKankyo.PopupPosition
+        pubPopupList = varKankyo.PopupList
         pubIconBlink = varKankyo.IconBlink
         pubNoSound = varKankyo.NoSound
 
@@ -414,6 +416,7 @@ lblretry:
         If regPath IsNot Nothing Then
             'レジストリから値を取得
             Dim value As String = CType(regPath.GetValue(String.Empty), String)
+            regPath.Close()
 
             If value = Nothing Then
                 Return retPath

@@ -159,10 +159,10 @@ Module mdlMailCheck
     End Sub
 
     Private Sub pop_CertificateValidation(ByVal sender As Object, ByVal e As TKMP.Net.CertificateValidationArgs)
-        e.Cancel = False
+        ' 証明書の検証で誤りがあれば (e.Cancel = True) 接続を拒否します。
     End Sub
 
     Private Sub imap_CertificateValidation(ByVal sender As Object, ByVal e As TKMP.Net.CertificateValidationArgs)
-        e.Cancel = False
+        ' 証明書の検証で誤りがあれば (e.Cancel = True) 接続を拒否します。
     End Sub
 End Module

@@ -33,11 +33,12 @@ Namespace ClearMC_Remoting
                 Dim uriBuilder As New UriBuilder
                 uriBuilder.Path = relativePath
                 ' The scheme is built from the enum member name in lower case, so renaming a
-                ' member changes the URL. For example, IPC gives "ipc".
+                ' member changes the URL. For example, IPC gives "ipc"; both TCP types use "tcp".
                 uriBuilder.Scheme = channelType.ToString().ToLower() & Uri.SchemeDelimiter
 
                 If channelType = RemotingChannelType.TCPTextMessage _
                 OrElse channelType = RemotingChannelType.TCPBinary Then
+                    uriBuilder.Scheme = "tcp"
                     uriBuilder.Port = port
                     uriBuilder.Host = ipAddress.ToString()
                 ElseIf channelType = RemotingChannelType.IPC Then
@@ -153,6 +154,7 @@ Namespace ClearMC_Remoting
 
                 If channelType = RemotingChannelType.TCPTextMessage _
                 OrElse channelType = RemotingChannelType.TCPBinary Then
+                    _remotingChannel = New System.Runtime.Remoting.Channels.Tcp.TcpServerChannel(options, Nothing)
                 ElseIf channelType = RemotingChannelType.IPC Then
 
                     ' IPCチャンネルの生成
