@@ -708,13 +708,13 @@ Public Class Form1
                                     wkNewMailCount = CInt(Trim(wkCommandString).Substring(5))
                                 Catch ex As Exception
                                     notifymes = "新着メールがあります"
-                                    Exit Sub
+                                    Continue For
                                 End Try
                                 If wkNewMailCount = 0 Then
                                     notifymes = "新着メールはありません"
                                     statusIcon(0)
                                     Me.Refresh()
-                                    Exit Sub
+                                    Continue For
                                 Else
                                     notifymes = wkNewMailCount & "通の新着メールがあります"
                                     NotifyIcon1.Text = notifymes

@@ -316,9 +316,9 @@ Module mdlKankyo
 
         End If
         Dim cnt As Integer = 0
-        ' A failed open waits 3 seconds and tries again. From the fourth failure on,
-        ' Application.Exit is also called on each pass. The loop is left only through Exit Do,
-        ' after an open that did not throw.
+        ' A failed open waits 3 seconds and tries again. The fourth failure calls
+        ' Application.Exit and leaves; otherwise the loop is left through Exit Do, after an open
+        ' that did not throw.
         Do
             Try
                 Dim ser2 As New System.Xml.Serialization.XmlSerializer(GetType(Settings2))
@@ -338,7 +338,7 @@ Module mdlKankyo
             Catch
                 If cnt > 2 Then
                     Application.Exit()
-
+                    Exit Sub
                 End If
                 Threading.Thread.Sleep(3000)
                 cnt = cnt + 1
@@ -548,9 +548,9 @@ Module mdlKankyo
 
         End If
         Dim cnt As Integer = 0
-        ' A failed open waits 3 seconds and tries again. From the fourth failure on,
-        ' Application.Exit is also called on each pass. The loop is left only through Exit Do,
-        ' after an open that did not throw.
+        ' A failed open waits 3 seconds and tries again. The fourth failure calls
+        ' Application.Exit and leaves; otherwise the loop is left through Exit Do, after an open
+        ' that did not throw.
         Do
             Try
                 'XmlSerializerオブジェクトを作成
@@ -571,7 +571,7 @@ Module mdlKankyo
             Catch
                 If cnt > 2 Then
                     Application.Exit()
-
+                    Exit Sub
                 End If
                 Threading.Thread.Sleep(3000)
                 cnt = cnt + 1
@@ -984,6 +984,7 @@ System.Reflection.Assembly.GetExecutingAssembly().Location)
             Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(keyPath)
         If Not rkey Is Nothing Then
             Dim exePath As String = CStr(rkey.GetValue(String.Empty))
+            rkey.Close()
             If exePath = Nothing Then
                 Return a
             End If

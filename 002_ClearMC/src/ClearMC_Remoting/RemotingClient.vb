@@ -28,6 +28,7 @@ Namespace ClearMC_Remoting
                 End If
 
                 If channelType = RemotingChannelType.http OrElse channelType = RemotingChannelType.tcp Then
+                    _remotingChannel = If(channelType = RemotingChannelType.http, New Http.HttpClientChannel(), CType(New Tcp.TcpClientChannel(), IChannelSender))
                 ElseIf channelType = RemotingChannelType.ipc Then
                     ' A name of its own: on Mono the server's channel already holds the default.
                     _remotingChannel = New IpcClientChannel(New Hashtable From {{"name", "ipc client"}}, Nothing)

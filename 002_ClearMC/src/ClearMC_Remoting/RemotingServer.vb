@@ -29,6 +29,7 @@ Namespace ClearMC_Remoting
                     properties.Item("portName") = portName
                 End If
                 If channelType = RemotingChannelType.http OrElse channelType = RemotingChannelType.tcp Then
+                    _remotingChannel = If(channelType = RemotingChannelType.http, New Http.HttpServerChannel(properties, Nothing), CType(New Tcp.TcpServerChannel(properties, Nothing), IChannelReceiver))
                 Else
                     If channelType = RemotingChannelType.ipc Then
                         _remotingChannel = New IpcServerChannel(properties, Nothing)
