@@ -14,7 +14,7 @@ Public Class QuotedPrintable
       c1 = AscW(Mid(buf, i, 1))
       If 0 <= c1 And c1 < &H80 Then
         x = x & Chr(c1)
-      ElseIf &HC0 <= c1 And c1 < &HE0 Then
+      ElseIf &HC0 <= c1 And c1 < &HE0 And i + 1 <= Len(buf) Then
         Dim c11 = c1
         i = i + 1
         c2 = AscW(Mid(buf, i, 1))
@@ -24,7 +24,7 @@ Public Class QuotedPrintable
           x = x & ChrW(c1)
         End If
 
-      ElseIf &HE0 <= c1 And c1 < &HF0 Then
+      ElseIf &HE0 <= c1 And c1 < &HF0 And i + 2 <= Len(buf) Then
         Dim c11 = c1
         i = i + 1
         c2 = AscW(Mid(buf, i, 1))
@@ -36,6 +36,11 @@ Public Class QuotedPrintable
         If Chr(Asc(ChrW(c1))) = ChrW(c1) Then
           x = x & ChrW(c1)
         End If
+      ElseIf &HF0 <= c1 And c1 < &HF8 And i + 3 <= Len(buf) Then
+        c1 = ((c1 And &H7) * &H40000) + ((AscW(Mid(buf, i + 1, 1)) And &H3F) * &H1000) + _
+          ((AscW(Mid(buf, i + 2, 1)) And &H3F) * &H40) + (AscW(Mid(buf, i + 3, 1)) And &H3F)
+        i = i + 3
+        x = x & Char.ConvertFromUtf32(c1)
       Else
         If Chr(Asc(ChrW(c1))) = ChrW(c1) Then
           x = x & ChrW(c1)
@@ -61,6 +66,8 @@ Public Class QuotedPrintable
     x = x.Replace("=" & vbCrLf, "")
     x = x.Replace("=" & vbCr, "")
     x = x.Replace("=" & vbLf, "")
+    ' Literal "%" and "+" are escaped so that UrlDecode below keeps them.
+    x = x.Replace("%", "%25").Replace("+", "%2B")
 
     Dim i = 0
     Dim j = 0

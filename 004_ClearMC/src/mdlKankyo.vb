@@ -107,7 +107,7 @@ Module mdlKankyo
         Dim i2 As Integer = 0
         ' If the file cannot be opened, the outer Catch waits 3 s and tries again. With i2
         ' counting 0, 1, 2 then 3, that is four attempts and up to 9 s of waiting before End. A
-        ' file that opens but fails to deserialize ends the application at once, with no retry.
+        ' file that opens but fails to deserialize ends the application at once, after telling why.
         While True
             Try
                 Dim serializer2 As New System.Xml.Serialization.XmlSerializer( _
@@ -117,6 +117,7 @@ Module mdlKankyo
                     settings2 = CType(serializer2.Deserialize(fs2), Settings2)
                     Exit While
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Critical)
                     End
                 Finally
                     ' This runs on Exit While too, so the stream is closed before the loop is
@@ -500,6 +501,7 @@ Module mdlKankyo
         End If
         '(既定)から実行ファイルのパスを取得する
         Dim path As String = CStr(regKey.GetValue(String.Empty))
+        regKey.Close()
         ' In VB string comparison, Nothing equals "", so this catches both.
         If path = Nothing Then
             Return exePath

@@ -633,7 +633,7 @@ NoFilter:
                             Dim WwordFlg As Boolean = False
 
                             cm.CommandText = "SELECT * FROM T_WhiteWord"
-                            Dim WWords As OleDbDataReader = cm.ExecuteReader()
+                            Using WWords As OleDbDataReader = cm.ExecuteReader()
                             While WWords.Read
                                 filterWord = WWords(0)
                                 If filterWord = "" Then Continue While
@@ -660,7 +660,7 @@ NoFilter:
                                 End If
                             End While
                             WWords.Close()
-                            WWords = Nothing
+                            End Using
 
                             If WwordFlg = True Then GoTo Fw
                         Catch ex As Exception
@@ -673,7 +673,7 @@ NoFilter:
                             Dim RefusalWordFlg As Boolean = False
 
                             cm.CommandText = "SELECT * FROM T_RefusalWord"
-                            Dim RWords As OleDbDataReader = cm.ExecuteReader()
+                            Using RWords As OleDbDataReader = cm.ExecuteReader()
                             While RWords.Read
                                 filterWord = RWords(0)
                                 If filterWord = "" Then Continue While
@@ -699,7 +699,7 @@ NoFilter:
                                 End If
                             End While
                             RWords.Close()
-                            RWords = Nothing
+                            End Using
                             If RefusalWordFlg = True Then
                                 IsFilter = True
                                 wkFilterFlg2(0) = "1"
@@ -969,12 +969,12 @@ Fw:
                             If subject = "" Then
                                 subwk2 = ""
                             Else
-                                subwk2 = Left(subject.Replace("'", "''"), 100)
+                                subwk2 = Left(subject, 100).Replace("'", "''")
                             End If
                             If 表示名取得(strFrom) = "" Then
                                 subwk3 = ""
                             Else
-                                subwk3 = Left(表示名取得(strFrom).Replace("'", "''"), 255)
+                                subwk3 = Left(表示名取得(strFrom), 255).Replace("'", "''")
                             End If
                             wkAccount = Account
                             tstr = "INSERT INTO T_Popup Values ('" & wkUID & "','" & subwk2 & "','" & subwk3 & "'," & wkAccount & "," & filterMulti & ")"
@@ -1058,7 +1058,6 @@ ListAdd:
                         strReceiveduID = mailData.UID.Replace("'", "''")
                         cm.CommandText = "INSERT INTO T_ReceivedMailList Values ('" & strReceiveduID & "','エラー','?件名読み込みに失敗しました',#" & ReceiveDate.ToString & "#," & EF1 & ",'" & ReceivedID & "',#" & wkdate & "#,'" & EncodeWeb & "'," & Account & ",0," & filterMulti & ",'" & wkFilterFlg3 & "')"
                         cm.ExecuteNonQuery()
-                        Exit For
                     Catch ex2 As Exception
                         GoTo ErrEnd
                     End Try
@@ -1464,7 +1463,7 @@ NoFilter:
                             Dim WwordFlg As Boolean = False
 
                             cm.CommandText = "SELECT * FROM T_WhiteWord"
-                            Dim WWords As OleDbDataReader = cm.ExecuteReader()
+                            Using WWords As OleDbDataReader = cm.ExecuteReader()
                             While WWords.Read
                                 filterWord = WWords(0)
                                 If filterWord = "" Then Continue While
@@ -1491,7 +1490,7 @@ NoFilter:
                                 End If
                             End While
                             WWords.Close()
-                            WWords = Nothing
+                            End Using
 
                             If WwordFlg = True Then GoTo Fw
                         Catch ex As Exception
@@ -1504,7 +1503,7 @@ NoFilter:
                             Dim RefusalWordFlg As Boolean = False
 
                             cm.CommandText = "SELECT * FROM T_RefusalWord"
-                            Dim RWords As OleDbDataReader = cm.ExecuteReader()
+                            Using RWords As OleDbDataReader = cm.ExecuteReader()
                             While RWords.Read
                                 filterWord = RWords(0)
                                 If filterWord = "" Then Continue While
@@ -1530,7 +1529,7 @@ NoFilter:
                                 End If
                             End While
                             RWords.Close()
-                            RWords = Nothing
+                            End Using
                             If RefusalWordFlg = True Then
                                 IsFilter = True
                                 wkFilterFlg2(0) = "1"
@@ -1800,12 +1799,12 @@ Fw:
                             If subject = "" Then
                                 subwk2 = ""
                             Else
-                                subwk2 = Left(subject.Replace("'", "''"), 100)
+                                subwk2 = Left(subject, 100).Replace("'", "''")
                             End If
                             If 表示名取得(strFrom) = "" Then
                                 subwk3 = ""
                             Else
-                                subwk3 = Left(表示名取得(strFrom).Replace("'", "''"), 255)
+                                subwk3 = Left(表示名取得(strFrom), 255).Replace("'", "''")
                             End If
                             wkAccount = Account
                             tstr = "INSERT INTO T_Popup Values ('" & wkUID & "','" & subwk2 & "','" & subwk3 & "'," & wkAccount & "," & filterMulti & ")"
@@ -1889,7 +1888,6 @@ ListAdd:
                         strReceiveduID = mailData.UID.Replace("'", "''")
                         cm.CommandText = "INSERT INTO T_ReceivedMailList Values ('" & strReceiveduID & "','エラー','?件名読み込みに失敗しました',#" & ReceiveDate.ToString & "#," & EF1 & ",'" & ReceivedID & "',#" & wkdate & "#,'" & EncodeWeb & "'," & Account & ",0," & filterMulti & ",'" & wkFilterFlg3 & "')"
                         cm.ExecuteNonQuery()
-                        Exit For
                     Catch ex2 As Exception
                         GoTo ErrEnd
                     End Try
@@ -1982,8 +1980,8 @@ ErrEnd:
 
             strFileName2 = Path.GetFileName(strFileName)
 
-            If Len(strFileName2) = 20 Then
-                'ファイルが20文字の場合
+            If Len(strFileName2) >= 20 Then
+                'ファイルが20文字以上の場合
                 If CLng(Left(strFileName2, 14)) < CLng(strDate) Then
                     'ファイル名が指定の日付より古い場合
                     Kill(strFileName)
@@ -2151,7 +2149,7 @@ enda:
         Try
             Dim FromValue As Integer = wkFrom.LastIndexOf("<")
             Dim FromValue2 As Integer = wkFrom.LastIndexOf(">")
-            If FromValue > 0 And FromValue2 > 0 Then
+            If FromValue >= 0 And FromValue2 > 0 Then
                 wkFrom = wkFrom.Substring(FromValue + 1, FromValue2 - FromValue - 1)
             End If
             Dim wkstr As String = wkFrom

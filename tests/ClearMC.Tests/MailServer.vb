@@ -9,6 +9,8 @@ Public Class MailServer
     Public Const ImapPort As Integer = 11143
     Public Const ImapsPort As Integer = 11993
     Private Const Maildir As String = "/tmp/clearmc-dovecot/test/Maildir"
+    ''' <summary>The server's certificate, made for 127.0.0.1.</summary>
+    Public Const Certificate As String = "/tmp/clearmc-dovecot/cert.pem"
 
     ''' <summary>Empties the mailbox, with dovecot's record of UIDs.</summary>
     Public Shared Sub Clear()

@@ -67,6 +67,13 @@ Public Class Programs
         File.WriteAllText(Path.Combine(DataFolder, "settings.config"), xml.ToString())
     End Sub
 
+    ''' <summary>Makes the test mail server's own certificate one that the programs trust under this home.</summary>
+    Public Sub TrustMailServer()
+        Dim sync As New ProcessStartInfo("cert-sync", "--quiet --user " & MailServer.Certificate) With {.UseShellExecute = False}
+        sync.EnvironmentVariables("HOME") = Home
+        Process.Start(sync).WaitForExit()
+    End Sub
+
     ''' <summary>A password as the programs save it.</summary>
     Public Shared Function Encrypt(password As String) As String
         Return CStr(Encryption.GetMethod("GetEncryptString").Invoke(Nothing, {password}))
