@@ -53,8 +53,8 @@ Partial Public Class Form2
             ' POP サーバーから、またはサーバーに送受信されるデータを表示できます
             AddHandler client.MessageSend, AddressOf pop_MessageSend
             AddHandler client.MessageReceive, AddressOf pop_MessageReceive
-            ' SSL または TLS が有効な場合、自己署名された証明書を受け入れるには、
-            ' 以下のようにして CertificateValidation イベントをハンドルする必要があります
+            ' SSL または TLS が有効な場合、サーバーの証明書は
+            ' CertificateValidation イベントで検証の結果どおりに扱われます
             If chkSSL.Checked Then
                 client.AuthenticationProtocol = AuthenticationProtocols.SSL
 
@@ -82,8 +82,8 @@ Partial Public Class Form2
             ' POP サーバーから、またはサーバーに送受信されるデータを表示できます
             AddHandler client.MessageSend, AddressOf pop_MessageSend
             AddHandler client.MessageReceive, AddressOf pop_MessageReceive
-            ' SSL または TLS が有効な場合、自己署名された証明書を受け入れるには、
-            ' 以下のようにして CertificateValidation イベントをハンドルする必要があります
+            ' SSL または TLS が有効な場合、サーバーの証明書は
+            ' CertificateValidation イベントで検証の結果どおりに扱われます
             If chkSSL.Checked Then
                 client.AuthenticationProtocol = AuthenticationProtocols.SSL
 
@@ -111,8 +111,8 @@ Partial Public Class Form2
             ' IMAP サーバーから、またはサーバーに送受信されるデータを表示できます
             AddHandler IMAPclient.MessageSend, AddressOf pop_MessageSend
             AddHandler IMAPclient.MessageReceive, AddressOf pop_MessageReceive
-            ' SSL または TLS が有効な場合、自己署名された証明書を受け入れるには、
-            ' 以下のようにして CertificateValidation イベントをハンドルする必要があります
+            ' SSL または TLS が有効な場合、サーバーの証明書は
+            ' CertificateValidation イベントで検証の結果どおりに扱われます
             If chkSSL.Checked Then
                 IMAPclient.AuthenticationProtocol = AuthenticationProtocols.SSL
 
@@ -139,8 +139,8 @@ Partial Public Class Form2
             ' POP サーバーから、またはサーバーに送受信されるデータを表示できます
             AddHandler client.MessageSend, AddressOf pop_MessageSend
             AddHandler client.MessageReceive, AddressOf pop_MessageReceive
-            ' SSL または TLS が有効な場合、自己署名された証明書を受け入れるには、
-            ' 以下のようにして CertificateValidation イベントをハンドルする必要があります
+            ' SSL または TLS が有効な場合、サーバーの証明書は
+            ' CertificateValidation イベントで検証の結果どおりに扱われます
             If chkSSL.Checked Then
                 client.AuthenticationProtocol = AuthenticationProtocols.SSL
 

@@ -111,6 +111,15 @@ Public Class SettingsProgramTests
         Desktop.XDoTool("key Return")
         ' After the failure, a box titled with the program's name shows what the server answered.
         Assert.True(Programs.WaitFor(Function() Windows("CLMcfg") = 1))
+
+        ' Over SSL, a server whose certificate this home does not trust is not logged on to.
+        Assert.True(Desktop.KeysTo("CLMcfg", "Return"))
+        Fill(window, 338, 162, "secret")
+        Click(window, 208, 197)
+        Fill(window, 308, 240, CStr(MailServer.Pop3sPort))
+        Click(window, 507, 159)
+        Threading.Thread.Sleep(3000)
+        Assert.Equal(1, Windows("接続テスト"))
     End Sub
 
     <Fact>
