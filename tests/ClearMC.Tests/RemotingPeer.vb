@@ -17,7 +17,7 @@ Public Class RemotingPeer
     Public Sub New(portName As String)
         Channel = New IpcServerChannel(New Hashtable From {{"portName", portName}, {"name", portName}}, Nothing)
         ChannelServices.RegisterChannel(Channel, False)
-        If RemotingConfiguration.GetRegisteredWellKnownServiceTypes().Length = 0 Then
+        If Not RemotingConfiguration.GetRegisteredWellKnownServiceTypes().Any(Function(entry) entry.ObjectUri = RelativePath) Then
             RemotingConfiguration.RegisterWellKnownServiceType(GetType(RemotingCommon), RelativePath, WellKnownObjectMode.Singleton)
         End If
         Received()
