@@ -20,7 +20,6 @@ Public Class RemotingChannelTests
         Dim channel = Function(port As Integer) As IChannel
                           Dim properties As New Hashtable From {{"name", "test " & port}}
                           If port > 0 Then properties("port") = port
-
                           If http Then Return New Http.HttpChannel(properties, Nothing, Nothing)
                           Return New Tcp.TcpChannel(properties, Nothing, Nothing)
                       End Function
