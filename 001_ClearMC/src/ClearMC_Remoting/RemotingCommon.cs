@@ -1,7 +1,5 @@
 using System;
 using System.Collections.Generic;
-using System.Linq;
-using System.Runtime.CompilerServices;
 
 namespace ClearMC.ClearMC_Remoting
 {
@@ -13,7 +11,7 @@ namespace ClearMC.ClearMC_Remoting
         {
             lock (_dataList)
             {
-                _dataList.Add(RuntimeHelpers.GetObjectValue(data));
+                _dataList.Add(data);
             }
         }
 
