@@ -241,11 +241,10 @@ Public Class Form1
     Private Sub RemotingClientSet(ByVal wkPortName As String)
 
         Dim ipAddress As System.Net.IPAddress = Nothing
-        Dim wkProtcolTypeNo As Integer = 2
 
         System.Net.IPAddress.TryParse(wkIP, ipAddress)
         If Not ipAddress Is Nothing Then
-            Dim channelType As ClearMC.ClearMC_Remoting.RemotingChannelType = CType(wkProtcolTypeNo, ClearMC.ClearMC_Remoting.RemotingChannelType)
+            Dim channelType As ClearMC.ClearMC_Remoting.RemotingChannelType = ClearMC.ClearMC_Remoting.RemotingChannelType.IPC
             Try
                 ClearMC_Remoting.RemotingClient.RegisterChannel(channelType, ipAddress, 18080, wkPortName, "Torlalio/ClearMailChecker")
             Catch ex As Exception
@@ -887,11 +886,10 @@ Public Class Form1
         End If
 
         Dim ipAddress As System.Net.IPAddress = Nothing
-        Dim wkProtcolTypeNo As Integer = 2
 
         System.Net.IPAddress.TryParse(wkIP, ipAddress)
         If Not ipAddress Is Nothing Then
-            Dim channelType As ClearMC.ClearMC_Remoting.RemotingChannelType = CType(wkProtcolTypeNo, ClearMC.ClearMC_Remoting.RemotingChannelType)
+            Dim channelType As ClearMC.ClearMC_Remoting.RemotingChannelType = ClearMC.ClearMC_Remoting.RemotingChannelType.IPC
             Try
                 ClearMC_Remoting.RemotingServer.RegisterChannel(channelType, ipAddress, 18080, "ClearMailCheckerMain", "Torlalio/ClearMailChecker")
             Catch ex As Exception

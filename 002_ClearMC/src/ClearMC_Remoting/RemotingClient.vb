@@ -2,7 +2,6 @@ Imports System.Net
 Imports System.Runtime.Remoting
 Imports System.Runtime.Remoting.Channels
 Imports System.Runtime.Remoting.Channels.Ipc
-Imports System.UriBuilder
 
 Namespace ClearMC_Remoting
     ''' <summary>
@@ -19,17 +18,17 @@ Namespace ClearMC_Remoting
                         .Path = relativePath,
                         .Scheme = channelType.ToString.ToLower & System.Uri.SchemeDelimiter
                     }
-                If channelType = RemotingChannelType.http OrElse channelType = RemotingChannelType.tcp Then
+                If channelType = RemotingChannelType.HTTP OrElse channelType = RemotingChannelType.TCP Then
                     uri.Port = port
                     uri.Host = ipAddress.ToString
 
-                ElseIf channelType = RemotingChannelType.ipc Then
+                ElseIf channelType = RemotingChannelType.IPC Then
                     uri.Host = portName
                 End If
 
-                If channelType = RemotingChannelType.http OrElse channelType = RemotingChannelType.tcp Then
-                    _remotingChannel = If(channelType = RemotingChannelType.http, New Http.HttpClientChannel(), CType(New Tcp.TcpClientChannel(), IChannelSender))
-                ElseIf channelType = RemotingChannelType.ipc Then
+                If channelType = RemotingChannelType.HTTP OrElse channelType = RemotingChannelType.TCP Then
+                    _remotingChannel = If(channelType = RemotingChannelType.HTTP, New Http.HttpClientChannel(), CType(New Tcp.TcpClientChannel(), IChannelSender))
+                ElseIf channelType = RemotingChannelType.IPC Then
                     ' A name of its own: on Mono the server's channel already holds the default.
                     _remotingChannel = New IpcClientChannel(New Hashtable From {{"name", "ipc client"}}, Nothing)
                 End If

@@ -21,17 +21,17 @@ Namespace ClearMC_Remoting
                 ' clients must use that same name as the host in their URI.
                 Dim properties As IDictionary = New Hashtable()
 
-                If channelType = RemotingChannelType.http OrElse channelType = RemotingChannelType.tcp Then
+                If channelType = RemotingChannelType.HTTP OrElse channelType = RemotingChannelType.TCP Then
                     properties.Item("useIpAddress") = True
                     properties.Item("port") = port
                     properties.Item("bindTo") = (New System.UriBuilder("", ipAddress.ToString)).Host
-                ElseIf channelType = RemotingChannelType.ipc Then
+                ElseIf channelType = RemotingChannelType.IPC Then
                     properties.Item("portName") = portName
                 End If
-                If channelType = RemotingChannelType.http OrElse channelType = RemotingChannelType.tcp Then
-                    _remotingChannel = If(channelType = RemotingChannelType.http, New Http.HttpServerChannel(properties, Nothing), CType(New Tcp.TcpServerChannel(properties, Nothing), IChannelReceiver))
+                If channelType = RemotingChannelType.HTTP OrElse channelType = RemotingChannelType.TCP Then
+                    _remotingChannel = If(channelType = RemotingChannelType.HTTP, New Http.HttpServerChannel(properties, Nothing), CType(New Tcp.TcpServerChannel(properties, Nothing), IChannelReceiver))
                 Else
-                    If channelType = RemotingChannelType.ipc Then
+                    If channelType = RemotingChannelType.IPC Then
                         _remotingChannel = New IpcServerChannel(properties, Nothing)
                     End If
                 End If
