@@ -1,4 +1,4 @@
-''' <summary>The window that shows a mail's source (Form3.3 fills txtMailSource and the title).</summary>
+''' <summary>The window that shows a mail's source (Form3.MailOpen fills txtMailSource and the title).</summary>
 Public Class Form4
     Inherits System.Windows.Forms.Form
 
