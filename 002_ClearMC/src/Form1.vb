@@ -639,9 +639,8 @@ Public Class Form1
 
             'レコードあればデータ更新
             If wkCommand.Length > 0 Then
-                Dim st As String = "", StringAll As New Text.StringBuilder(st)
+                Dim st As String = ""
                 For Each st In wkCommand
-                    StringAll.Append(st)
                     wkCommandString = st
                     Select Case Trim(wkCommandString)
                         Case "OpenCheck"
