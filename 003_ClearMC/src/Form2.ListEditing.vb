@@ -1,7 +1,7 @@
 Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles btnSoundSelect.Click
+    Private Sub btnSoundSelect_Click(sender As System.Object, e As System.EventArgs) Handles btnSoundSelect.Click
         OpenFileDialog1.InitialDirectory = txtSoundFile.Text
         OpenFileDialog1.FileName = System.IO.Path.GetFileName(txtSoundFile.Text)
         ' Cancel keeps the sound file as it was; only an empty name falls back to the default sound.

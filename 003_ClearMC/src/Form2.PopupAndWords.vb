@@ -76,7 +76,7 @@ Partial Public Class Form2
 
     End Sub
 
-    Private Sub rdbGlass_CheckedChanged(sender As Object, e As EventArgs) Handles rdbColor.CheckedChanged
+    Private Sub rdbColor_CheckedChanged(sender As Object, e As EventArgs) Handles rdbColor.CheckedChanged
 
     End Sub
 
@@ -84,7 +84,7 @@ Partial Public Class Form2
 
     End Sub
 
-    Private Sub Button34_Click(sender As Object, e As EventArgs) Handles btnColorSelect.Click
+    Private Sub btnColorSelect_Click(sender As Object, e As EventArgs) Handles btnColorSelect.Click
         rdbColor.Checked = True
         ColorDialog1.ShowDialog()
         timPopup.Start()
@@ -322,7 +322,7 @@ Partial Public Class Form2
         txtBodyColor.Text = CStr(ColorDialog2.Color.ToArgb)
     End Sub
 
-    Private Sub settingload_Tick(sender As Object, e As EventArgs) Handles SettingLoad.Tick
+    Private Sub SettingLoad_Tick(sender As Object, e As EventArgs) Handles SettingLoad.Tick
 
         Dim wkAcount As Integer = CInt(txtAccount.Text)
 
@@ -539,7 +539,6 @@ L0:
 
             If OtherDat.Length > 0 Then
                 Dim GetMsg As String = ""
-                Dim sbClientResult As New System.Text.StringBuilder(GetMsg)
                 For Each s As String In OtherDat
                     GetMsg = s
 
