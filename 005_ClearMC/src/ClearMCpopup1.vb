@@ -83,9 +83,9 @@ Public Class ClearMCpopup1
         Me.Controls.Add(lblFrom)
         ' The labels forward mouse events so clicking and moving also work over the text.
         AddHandler lblFrom.Click, AddressOf Me.ClearMCpopup_MouseClick
-        AddHandler lblFrom.MouseDown, AddressOf Me.Form1_MouseDown
-        AddHandler lblFrom.MouseUp, AddressOf Me.Form1_MouseUp
-        AddHandler lblFrom.MouseMove, AddressOf Me.Form1_MouseMove
+        AddHandler lblFrom.MouseDown, AddressOf Me.ClearMCpopup1_MouseDown
+        AddHandler lblFrom.MouseUp, AddressOf Me.ClearMCpopup1_MouseUp
+        AddHandler lblFrom.MouseMove, AddressOf Me.ClearMCpopup1_MouseMove
 
         'ラベル作成
         Dim lblSubject As New Label
@@ -103,9 +103,9 @@ Public Class ClearMCpopup1
         lblSubject.BackColor = Color.Transparent
         Me.Controls.Add(lblSubject)
         AddHandler lblSubject.Click, AddressOf Me.ClearMCpopup_MouseClick
-        AddHandler lblSubject.MouseDown, AddressOf Me.Form1_MouseDown
-        AddHandler lblSubject.MouseUp, AddressOf Me.Form1_MouseUp
-        AddHandler lblSubject.MouseMove, AddressOf Me.Form1_MouseMove
+        AddHandler lblSubject.MouseDown, AddressOf Me.ClearMCpopup1_MouseDown
+        AddHandler lblSubject.MouseUp, AddressOf Me.ClearMCpopup1_MouseUp
+        AddHandler lblSubject.MouseMove, AddressOf Me.ClearMCpopup1_MouseMove
 
         '本文テキストボックス作成
         Dim MyTextBox As New TextBox
@@ -153,7 +153,7 @@ Public Class ClearMCpopup1
 
     End Sub
 #Region "マウスクリックによるリサイズ"
-    Private Sub Form1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub ClearMCpopup1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         If (e.Button And MouseButtons.Left) = MouseButtons.Left Then
             draggingflg = False
             mousePoint = New Point(e.X, e.Y)
@@ -176,13 +176,13 @@ Public Class ClearMCpopup1
         e.Handled = True '何もしない
     End Sub
 
-    Private Sub Form1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
+    Private Sub ClearMCpopup1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseUp
         ' Release ends any resize mode; the next press must pick a new one.
         MouseDownSw = 0
         dragging = False
     End Sub
 
-    Private Sub Form1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub ClearMCpopup1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
         Dim EX As Integer = e.Location.X 'マウスのX座標
         Dim EY As Integer = e.Location.Y 'マウスのY座標

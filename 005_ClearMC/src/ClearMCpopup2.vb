@@ -127,9 +127,9 @@ Public Class ClearMCpopup2
             ' Labels share the form's mouse handlers so the popup can be dragged from its text.
             ' e.X and e.Y are then relative to the label.
             AddHandler lblFrom.Click, AddressOf ClearMCpopup_MouseClick
-            AddHandler lblFrom.MouseDown, AddressOf Form1_MouseDown
-            AddHandler lblFrom.MouseUp, AddressOf Form1_MouseUp
-            AddHandler lblFrom.MouseMove, AddressOf Form1_MouseMove
+            AddHandler lblFrom.MouseDown, AddressOf ClearMCpopup2_MouseDown
+            AddHandler lblFrom.MouseUp, AddressOf ClearMCpopup2_MouseUp
+            AddHandler lblFrom.MouseMove, AddressOf ClearMCpopup2_MouseMove
 
 
             '件名のLabel
@@ -151,9 +151,9 @@ Public Class ClearMCpopup2
             Controls.Add(lblSubject)
 
             AddHandler lblSubject.Click, AddressOf ClearMCpopup_MouseClick
-            AddHandler lblSubject.MouseDown, AddressOf Form1_MouseDown
-            AddHandler lblSubject.MouseUp, AddressOf Form1_MouseUp
-            AddHandler lblSubject.MouseMove, AddressOf Form1_MouseMove
+            AddHandler lblSubject.MouseDown, AddressOf ClearMCpopup2_MouseDown
+            AddHandler lblSubject.MouseUp, AddressOf ClearMCpopup2_MouseUp
+            AddHandler lblSubject.MouseMove, AddressOf ClearMCpopup2_MouseMove
 
 
             'メール
@@ -268,7 +268,7 @@ Public Class ClearMCpopup2
         Me.MinimumSize = New Size(20, 20)
     End Sub
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown
+    Private Sub ClearMCpopup2_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseDown
 
         If (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left Then
             ' draggingflg is cleared on every left press, so only movement after this press can
@@ -304,7 +304,7 @@ Public Class ClearMCpopup2
         e.Handled = True
     End Sub
 
-    Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseUp
+    Private Sub ClearMCpopup2_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseUp
 
         ' Clearing MouseDownSw ends any resize mode.
         MouseDownSw = 0
@@ -316,7 +316,7 @@ Public Class ClearMCpopup2
     Private memX As Integer
     Private mousePoint As Point
 
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseMove
+    Private Sub ClearMCpopup2_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseMove
 
         Dim NowX As Integer
         Dim NowY As Integer
@@ -413,85 +413,85 @@ Public Class ClearMCpopup2
 
                 draggingflg = True
                 nowPt = New Point(e.X, e.Y)
-                Dim nowixX As Integer = nowPt.X
-                Dim nowiyY As Integer = nowPt.Y
+                Dim pointerX As Integer = nowPt.X
+                Dim pointerY As Integer = nowPt.Y
                 Select Case MouseDownSw
                     Case 1 '右にドラッグ
                         ' Right and bottom edges simply follow the pointer, since e.X and e.Y are
                         ' distances from the form's left and top.
-                        Me.Width = nowixX
+                        Me.Width = pointerX
                     Case 2 '下にドラッグ
-                        Me.Height = nowiyY
+                        Me.Height = pointerY
 
                     Case 3 '右下にドラッグ
-                        Me.Width = nowixX
-                        Me.Height = nowiyY
+                        Me.Width = pointerX
+                        Me.Height = pointerY
 
                     Case 4 '左にドラッグ
-                        Dim money As Integer
+                        Dim moved As Integer
                         ' When the left edge is dragged, the width shrinks by the pointer's
                         ' movement and Left moves by the same amount, so the right edge stays
                         ' fixed. For example, Left 100 and Width 300 dragged by +10 gives Left 110
                         ' and Width 290.
-                        money = e.X - mousePoint.X
-                        Me.Width -= money
+                        moved = e.X - mousePoint.X
+                        Me.Width -= moved
                         ' Left follows only while it stays more than 20 px short of the original
                         ' right edge (memLeft + memWidth). Past that point it may only move back
                         ' leftward.
                         If memLeft + memWidth > Me.Left + 20 Then
-                            Me.Left += money
-                        ElseIf money < 0 Then
-                            Me.Left += money
+                            Me.Left += moved
+                        ElseIf moved < 0 Then
+                            Me.Left += moved
                         End If
                     Case 5 '上にドラッグ
-                        Dim money As Integer
-                        money = e.Y - mousePoint.Y
-                        Me.Height -= money
+                        Dim moved As Integer
+                        moved = e.Y - mousePoint.Y
+                        Me.Height -= moved
                         ' Same rule as the left edge, applied to Top against the original bottom
                         ' edge (memTop + memHeight).
                         If memTop + memHeight > Me.Top + 20 Then
-                            Me.Top += money
-                        ElseIf money < 0 Then
-                            Me.Top += money
+                            Me.Top += moved
+                        ElseIf moved < 0 Then
+                            Me.Top += moved
                         End If
 
                     Case 6 '左上にドラッグ
-                        Dim money2, money3 As Integer
-                        money2 = e.X - mousePoint.X
-                        Me.Width -= money2
+                        Dim movedX, movedY As Integer
+                        movedX = e.X - mousePoint.X
+                        Me.Width -= movedX
                         If memLeft + memWidth > Me.Left + 20 Then
-                            Me.Left += money2
-                        ElseIf money2 < 0 Then
-                            Me.Left += money2
+                            Me.Left += movedX
+                        ElseIf movedX < 0 Then
+                            Me.Left += movedX
                         End If
-                        money3 = e.Y - mousePoint.Y
-                        Me.Height -= money3
+                        movedY = e.Y - mousePoint.Y
+                        Me.Height -= movedY
                         If memTop + memHeight > Me.Top + 20 Then
-                            Me.Top += money3
-                        ElseIf money3 < 0 Then
-                            Me.Top += money3
+                            Me.Top += movedY
+                        ElseIf movedY < 0 Then
+                            Me.Top += movedY
                         End If
 
                     Case 7 '左下にドラッグ
-                        Dim money As Integer
-                        money = e.X - mousePoint.X
-                        Me.Width -= money
+                        Dim moved As Integer
+                        moved = e.X - mousePoint.X
+                        Me.Width -= moved
                         If memLeft + memWidth > Me.Left + 20 Then
-                            Me.Left += money
-                        ElseIf money < 0 Then
-                            Me.Left += money
+                            Me.Left += moved
+                        ElseIf moved < 0 Then
+                            Me.Left += moved
                         End If
-                        Me.Height = nowiyY
+                        Me.Height = pointerY
                     Case 8 '右上にドラッグ
-                        Me.Width = nowixX
+                        Me.Width = pointerX
 
-                        Dim money As Integer
-                        money = e.Y - mousePoint.Y
-                        Me.Height -= money
+                        Dim moved As Integer
+                        moved = e.Y - mousePoint.Y
+                        Me.Height -= moved
                         If memTop + memHeight > Me.Top + 20 Then
-                            Me.Top += money
-                        ElseIf money < 0 Then
-                            Me.Top += money
+                            Me.Top += moved
+                        ElseIf moved < 0 Then
+                            Me.Top += moved
                         End If
                 End Select
 
@@ -607,7 +607,7 @@ Public Class ClearMCpopup2
     Private Sub ClearMCpopup_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            ' Form1_MouseDown has already shown or hidden the body for this right button.
+            ' ClearMCpopup2_MouseDown has already shown or hidden the body for this right button.
         Else
 
             ' After a drag, the release is ignored. A left click while the body is hidden ends the

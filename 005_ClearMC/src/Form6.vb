@@ -62,7 +62,7 @@ Public Class Form6
     Private PopupHandle As Integer
     Private MusicStartSw As Integer
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form6_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Me.Visible = False
         Me.Hide()
@@ -253,7 +253,7 @@ Public Class Form6
             If pubPopupList = 1 Then
                 Try
                     ' On the first load taskbarNotifier3 is still Nothing, so Close throws. The
-                    ' Catch then skips this NextPopup, and Form1_Load opens the first window
+                    ' Catch then skips this NextPopup, and Form6_Load opens the first window
                     ' itself.
                     taskbarNotifier3.Close()
                     taskbarNotifier3 = Nothing
@@ -543,7 +543,6 @@ Public Class Form6
             ' 受信したメッセージがある場合
             If DataList.Length > 0 Then
                 Dim splitS As String = ""
-                Dim ddd As New System.Text.StringBuilder(splitS)
                 For Each Msg In DataList
                     ' Msgをforeachして処理
                     splitS = Msg
