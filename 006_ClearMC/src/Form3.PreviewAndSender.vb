@@ -280,8 +280,6 @@ Partial Public Class Form3
             If 0 < wkData.Length Then
                 Dim str As String = ""
 
-                Dim sb As New StringBuilder(str)
-
                 For Each item As Object In wkData
 
                     str = item
