@@ -86,14 +86,14 @@ Public Class Form1
 
             'NGENによるインストール
             Try
-                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\ClearMC.exe" & Chr(34), 0)
-                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMcfg.exe" & Chr(34), 0)
-                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMchk.exe" & Chr(34), 0)
-                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMpopup.exe" & Chr(34), 0)
-                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMview.exe" & Chr(34), 0)
+                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\ClearMC.exe" & Chr(34), AppWinStyle.Hide)
+                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMcfg.exe" & Chr(34), AppWinStyle.Hide)
+                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMchk.exe" & Chr(34), AppWinStyle.Hide)
+                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMpopup.exe" & Chr(34), AppWinStyle.Hide)
+                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMview.exe" & Chr(34), AppWinStyle.Hide)
 
-                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMCom.dll" & Chr(34), 0)
-                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\TKMP.dll" & Chr(34), 0)
+                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMCom.dll" & Chr(34), AppWinStyle.Hide)
+                Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\TKMP.dll" & Chr(34), AppWinStyle.Hide)
 
             Catch ex As Exception
 
@@ -138,28 +138,28 @@ Public Class Form1
             If cmd = "/first" Then
                 'NGENによるインストール
                 Try
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\ClearMC.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMcfg.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMchk.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMpopup.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMview.exe" & Chr(34), 0)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\ClearMC.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMcfg.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMchk.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMpopup.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMview.exe" & Chr(34), AppWinStyle.Hide)
 
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMCom.dll" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\TKMP.dll" & Chr(34), 0)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMCom.dll" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\TKMP.dll" & Chr(34), AppWinStyle.Hide)
                 Catch ex As Exception
                 End Try
                 FirstSW = True
             ElseIf cmd = "/update" Then
                 'NGENによるインストール
                 Try
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\ClearMC.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMcfg.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMchk.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMpopup.exe" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMview.exe" & Chr(34), 0)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\ClearMC.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMcfg.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMchk.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMpopup.exe" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMview.exe" & Chr(34), AppWinStyle.Hide)
 
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMCom.dll" & Chr(34), 0)
-                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\TKMP.dll" & Chr(34), 0)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\CLMCom.dll" & Chr(34), AppWinStyle.Hide)
+                    Shell(System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory() & "ngen.exe install " & Chr(34) & GetAppPath() & "\TKMP.dll" & Chr(34), AppWinStyle.Hide)
                 Catch ex As Exception
                 End Try
             End If
@@ -337,7 +337,7 @@ Public Class Form1
 
     Private Sub PopupOpen()
 
-        Shell(GetAppPath() & "\CLMpopup.exe", 1)
+        Shell(GetAppPath() & "\CLMpopup.exe", AppWinStyle.NormalFocus)
 
     End Sub
 
@@ -467,7 +467,7 @@ Public Class Form1
                     RemotingSend("ClearMailCheckerView", "ClearMViewClose")
                     RemotingSend("ClearMailCheckerPopup", "ClearMPopupClose")
                     RemotingSend("ClearMailCheckerSetting", "ClearMSettingClose")
-                    Shell(GetAppPath() & "\ClearMCUpdate.exe", 1)
+                    Shell(GetAppPath() & "\ClearMCUpdate.exe", AppWinStyle.NormalFocus)
                     Application.Exit()
                 End If
         End Select
@@ -478,7 +478,7 @@ Public Class Form1
 
         If FormOpen = False Then
             Try
-                Shell(GetAppPath() & "\CLMview.exe", 1)
+                Shell(GetAppPath() & "\CLMview.exe", AppWinStyle.NormalFocus)
             Catch
             End Try
         End If
@@ -576,7 +576,7 @@ Public Class Form1
     End Function
     Private Sub Timer6_Tick(sender As Object, e As EventArgs) Handles Timer6.Tick
         Timer6.Stop()
-        Shell(GetAppPath() & "\CLMview.exe", 1)
+        Shell(GetAppPath() & "\CLMview.exe", AppWinStyle.NormalFocus)
     End Sub
 
 

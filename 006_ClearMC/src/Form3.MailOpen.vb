@@ -312,7 +312,7 @@ Partial Public Class Form3
 
                 If imap(AccNo).Connected = False Then
                     If TKMPConnect_Imap(AccNo) = -1 Then
-                        MsgBox("接続失敗", 48, "")
+                        MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                         Exit Sub
                     End If
                 End If
@@ -365,7 +365,7 @@ Partial Public Class Form3
             Else
                 If pop(AccNo).Connected = False Then
                     If TKMPConnect(AccNo) = -1 Then
-                        MsgBox("接続失敗", 48, "")
+                        MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                         Exit Sub
                     End If
                 End If
@@ -454,12 +454,12 @@ Partial Public Class Form3
                 Try
                     If imap(AccNo).Connected = False Then
                         If TKMPConnect_Imap(AccNo) = -1 Then
-                            MsgBox("接続失敗", 48, "")
+                            MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                             Exit Sub
                         End If
                     End If
                 Catch ex As Exception
-                    MsgBox("接続失敗", 48, "")
+                    MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                     Exit Sub
                 End Try
 
@@ -483,12 +483,12 @@ Partial Public Class Form3
                 Try
                     If pop(AccNo).Connected = False Then
                         If TKMPConnect(AccNo) = -1 Then
-                            MsgBox("接続失敗", 48, "")
+                            MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                             Exit Sub
                         End If
                     End If
                 Catch ex As Exception
-                    MsgBox("接続失敗", 48, "")
+                    MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                     Exit Sub
                 End Try
 
@@ -585,7 +585,7 @@ Partial Public Class Form3
 
                         If imap(AccNo).Connected = False Then
                             If TKMPConnect_Imap(AccNo) = -1 Then
-                                MsgBox("接続失敗", 48, "")
+                                MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                                 Exit Sub
                             End If
                         End If
@@ -629,7 +629,7 @@ Partial Public Class Form3
                     Else
                         If pop(AccNo).Connected = False Then
                             If TKMPConnect(AccNo) = -1 Then
-                                MsgBox("接続失敗", 48, "")
+                                MsgBox("接続失敗", MsgBoxStyle.Exclamation, "")
                                 Exit Sub
                             End If
                         End If
