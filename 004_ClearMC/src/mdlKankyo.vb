@@ -234,9 +234,9 @@ Module mdlKankyo
                 pubFromColor(i) = CInt(Split(settings2.FromColor, ";")(i))
             Catch
                 pubFont(i) = "MS UI Gothic"
-                pubSubjectFontSize(i) = CInt("9.0")
-                pubBodyFontSize(i) = CInt("8.0")
-                pubFromFontSize(i) = CInt("8.0")
+                pubSubjectFontSize(i) = 9
+                pubBodyFontSize(i) = 8
+                pubFromFontSize(i) = 8
                 ' 8-digit VB hex literals are signed Integers. &HFF0000FF is -16776961 and
                 ' &HFF000000 is -16777216, and CStr writes them back in that negative decimal
                 ' form.

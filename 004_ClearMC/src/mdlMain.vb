@@ -55,8 +55,8 @@ Module mdlMain
 
         Dim hostEntry As IPHostEntry = Dns.GetHostEntry(Dns.GetHostName())
         If 0 < hostEntry.AddressList.Length Then
-            For Each wsk In hostEntry.AddressList
-                wkIP = wsk.ToString
+            For Each address In hostEntry.AddressList
+                wkIP = address.ToString
                 Exit For
             Next
 
