@@ -1,5 +1,3 @@
-Imports TKMPCOM
-
 Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 

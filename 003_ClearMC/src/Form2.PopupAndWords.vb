@@ -1,5 +1,3 @@
-Imports TKMP.Controls
-Imports CLMCom
 Imports System.Data.OleDb
 Imports System.IO
 Imports System.Text
