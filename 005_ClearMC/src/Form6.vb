@@ -4,7 +4,6 @@ Imports System.Net
 Imports TKMP
 Imports TKMP.Net
 Imports TKMP.Reader
-Imports TKMP.Writer
 Imports System.Threading
 
 Public Class Form6
