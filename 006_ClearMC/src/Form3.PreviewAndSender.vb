@@ -311,7 +311,6 @@ Partial Public Class Form3
 
         Dim wkFilename As String
         Dim UID As String = ""
-        Dim FromAddress As String
         Dim MailCharset As String
         Dim wkAccountNo As Integer
 

@@ -5,7 +5,6 @@ Imports System.Net.Mail
 Imports CLMCom
 Imports System.Runtime.Remoting
 Imports System.Text.RegularExpressions
-Imports TKMP.Lzh
 Partial Public Class Form3
     Inherits System.Windows.Forms.Form
 
