@@ -57,14 +57,17 @@ Public Class Desktop
 
     ''' <summary>
     ''' Waits for a shown top-level window with the title (a button or label may bear it too), types
-    ''' the keys to it and waits for that window to go.
+    ''' the keys to it and waits for that window to go; they are typed again while it stays, as a
+    ''' window that has just shown can miss them.
     ''' </summary>
     Public Shared Function KeysTo(title As String, keys As String) As Boolean
         Dim window As String = WaitForWindow(title, topLevel:=True)
         If window Is Nothing Then Return False
-        XDoTool("windowfocus " & window)
-        XDoTool("key --window " & window & " " & keys)
-        Return Programs.WaitFor(Function() Not ShownWindows().Contains(window))
+        Return Programs.WaitFor(Function()
+                                    XDoTool("windowfocus " & window)
+                                    XDoTool("key --window " & window & " " & keys)
+                                    Return Programs.WaitFor(Function() Not ShownWindows().Contains(window), 5)
+                                End Function)
     End Function
 
     ''' <summary>Where xdotool places the window on the screen, as x and y.</summary>
